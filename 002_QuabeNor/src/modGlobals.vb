@@ -1,0 +1,116 @@
+Option Compare Text
+Option Strict Off
+Option Explicit On
+
+Imports System.Data.OleDb
+Imports C1.Win.C1PrintDocument
+Imports C1.Win.C1Report
+Imports System.Management
+
+Module modGlobals
+
+    '======== Allgemeines ========
+    Declare Function LockWindowUpdate Lib "user32" (ByVal hwndLock As Long) As Long
+
+    ''' <summary>
+    ''' Document folder. OpenPDF and OpenPDFSuchen append "\" and the file name to it.
+    ''' </summary>
+    Public strSYSDBPfad As String    'Pfad zur Datenbank.
+    ''' <summary>
+    ''' Main does not change this value; it sets strSYSVersion and dblSoftwareVersion instead.
+    ''' </summary>
+    Public strSYSQuabeNorVersion As String = "1.00.000"
+
+    '======== Datenbank Verbindungs - Zeichenfolge ========
+    Public strConnectionRead As String
+    Public strConnectionIndexRead As String
+    Public strConnectionSeitenIndexRead As String
+    Public strConnectionWrite As String
+    Public strConnectionIndexWrite As String
+    Public strConnectionSeitenIndexWrite As String
+
+    '======== Drucker ========
+    Public aktDrucker As String
+    ''' <summary>
+    ''' While True, OpenPDF refuses to open any document. OpenPDFSuchen does not check this flag.
+    ''' </summary>
+    Public bolAktDruck As Boolean
+
+    '======== Datatables ========
+    Public dtPubInhaltsverzeichnis As DataTable
+    Public dtProduktgruppen As DataTable
+    Public dtProduktionen As DataTable
+    Public dtProduktgruppenArtikelgruppen As DataTable
+    Public dtProduktgruppenArtikelgruppenArtikel As DataTable
+    Public dtAktuellStrasse As DataTable
+    Public dtAktuellSchiene As DataTable
+
+    '======== Stichtag ========		
+    Public datPUBStichtag As Date
+    Public datPUBLetzterStichtag As Date
+    Public datPUBLizenzStichtag As Date
+    Public datPUBDatenStichtag As Date
+    Public datPUBLetztesUpdate As Date
+
+
+    '======== aktuelles System ========
+    Public strSYSKunde As String
+    Public strSYSOrt As String
+    Public strSYSLizenzkey As String
+    Public strSYSRegistrierkey As String
+    Public strSYSFreischaltkey As String
+    Public intSYSLizenzart As Long
+    Public strSYSIDProduktgruppe As String
+    Public intSYSIDINTProduktgruppe As Long
+    Public intSYSLizenznummer As Long
+    Public strSYSMachineID As String
+    Public strSYSIDLizenzen As String
+    Public strSYSVersion As String
+
+    Public aktSYSDatenpfad As DatenpfadAktiv
+
+    Public strSYSProxyServer As String
+    Public strSYSProxyUser As String
+    Public strSYSProxyPassword As String
+    Public strSYSProxyDomain As String
+    Public bolSYSSchulversion As Boolean
+
+    '======== Software Version ========		
+    Public dblSoftwareVersion As Double
+
+
+    '------------------------------------------------------------------------
+    '  Procedure: Main()                                                
+    '------------------------------------------------------------------------
+    '
+    'Parameter:                                                            
+    '         <empty>                                                     
+    '                                                                     
+    'Returns:  <empty>                                                     
+    '                                                                     
+    'Version:   2005-09-08     Erstellung                  
+    '                                                                     
+    '------------------------------------------------------------------------
+    Public Sub Main()
+
+        Dim Fehler As Exception
+
+        ' Both version values are set before the main form is built, so GetFormStart and the form
+        ' can already read them.
+        dblSoftwareVersion = 1.0
+        strSYSVersion = "1.00.50"
+        ' The form is created outside the Try, so an exception in its constructor is not caught
+        ' here.
+        Dim frmHaupt As New frmHaupt
+        ' An exception from GetFormStart or from the message loop is only stored in Fehler, and
+        ' Main then returns without showing anything.
+        Try
+            GetFormStart(frmHaupt)
+            System.Windows.Forms.Application.Run(frmHaupt)
+        Catch Ex As Exception
+            Fehler = Ex
+        End Try
+
+    End Sub
+
+End Module
