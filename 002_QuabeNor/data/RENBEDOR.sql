@@ -1,6 +1,6 @@
 -- Schema of RENBEDOR.fgd (catalogue, licences, software versions) as an SQLite database.
 -- Column types as the OleDb stand-in (stubs/OleDb/OleDbConnection.vb) maps Jet's: DATETIME gives
--- DateTime (stored as 'yyyy-MM-dd HH:mm:ss'), BIT NOT NULL DEFAULT 0 a Boolean (Jet Yes/No, 0 or
+-- DateTime (stored as 'yyyy-MM-dd HH:mm:ss'), BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0 a Boolean (Jet Yes/No, 0 or
 -- 1), INT an Int32 (Jet Long Integer), DOUBLE a Double, TEXT COLLATE NOCASE text and memo (Jet
 -- compares text without case). IDs are text, as the code passes and filters them as strings; only
 -- the IDINT*, IDArt, IDLizenz*, Lizenznummer and number columns are numbers. Every table has a
@@ -12,9 +12,9 @@ CREATE TABLE vgProduktgruppe (
     Bezeichnung TEXT COLLATE NOCASE,
     Langtext TEXT COLLATE NOCASE,
     Sortierung INT,
-    CD BIT NOT NULL DEFAULT 0,
-    Intern BIT NOT NULL DEFAULT 0,
-    nAktiv BIT NOT NULL DEFAULT 0
+    CD BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    Intern BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    nAktiv BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0
 );
 
 CREATE TABLE staLizenzen (
@@ -53,7 +53,7 @@ CREATE TABLE staCDProduktion (
     Erstelldatum DATETIME,
     LetztesStichdatum DATETIME,
     Stichdatum DATETIME,
-    nAktiv BIT NOT NULL DEFAULT 0
+    nAktiv BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0
 );
 
 -- IDArt: 1, 2, 3 = heading of level 1, 2, 3; 4 = document (shown through its newest version).
@@ -70,8 +70,8 @@ CREATE TABLE staProduktgruppenstruktur (
     GBTitel TEXT COLLATE NOCASE,
     Ausgabedatum DATETIME,
     Ausserkraftdatum DATETIME,
-    nAnzeigen BIT NOT NULL DEFAULT 0,
-    nAktiv BIT NOT NULL DEFAULT 0
+    nAnzeigen BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    nAktiv BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0
 );
 
 -- Exception entries: they stand in the contents in place of their structure row's sub-entries.
@@ -90,8 +90,8 @@ CREATE TABLE staProduktgruppenstrukturAusnahmen (
     Aenderungsdatum DATETIME,
     ErsetztAm DATETIME,
     Ausserkraftdatum DATETIME,
-    nAnzeigen BIT NOT NULL DEFAULT 0,
-    nAktiv BIT NOT NULL DEFAULT 0
+    nAnzeigen BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    nAktiv BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0
 );
 
 -- *Link columns hold the file name with a leading backslash (the online update writes to
@@ -110,15 +110,15 @@ CREATE TABLE staProduktVersionen (
     Ausserkraftdatum DATETIME,
     Ausserkraftzahl INT,
     Notifikationsnummer TEXT COLLATE NOCASE,
-    Verbindlich BIT NOT NULL DEFAULT 0,
+    Verbindlich BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
     Verbindlichzahl INT,
     DateiLink TEXT COLLATE NOCASE,
     DateiDatei TEXT COLLATE NOCASE,
     DateiExt TEXT COLLATE NOCASE,
     DateiDatum DATETIME,
-    vorhanden BIT NOT NULL DEFAULT 0,
-    gechecked BIT NOT NULL DEFAULT 0,
-    nAktiv BIT NOT NULL DEFAULT 0
+    vorhanden BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    gechecked BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    nAktiv BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0
 );
 
 CREATE TABLE staProduktVersionenArtikel (
@@ -140,8 +140,8 @@ CREATE TABLE staProduktgruppenArtikelgruppen (
     Bezeichnung TEXT COLLATE NOCASE,
     Langtext TEXT COLLATE NOCASE,
     Sortierung INT,
-    CD BIT NOT NULL DEFAULT 0,
-    nAktiv BIT NOT NULL DEFAULT 0
+    CD BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    nAktiv BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0
 );
 
 CREATE TABLE staProduktgruppenArtikelgruppenArtikel (
@@ -158,14 +158,14 @@ CREATE TABLE staProduktgruppenArtikelgruppenArtikel (
     Ausserkraftdatum DATETIME,
     Ausserkraftzahl INT,
     Notifikationsnummer TEXT COLLATE NOCASE,
-    Verbindlich BIT NOT NULL DEFAULT 0,
+    Verbindlich BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
     Verbindlichzahl INT,
-    Vergriffen BIT NOT NULL DEFAULT 0,
-    Ersetzt BIT NOT NULL DEFAULT 0,
+    Vergriffen BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    Ersetzt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
     ErsetztDurch TEXT COLLATE NOCASE,
-    vorhanden BIT NOT NULL DEFAULT 0,
-    gechecked BIT NOT NULL DEFAULT 0,
-    nAktiv BIT NOT NULL DEFAULT 0
+    vorhanden BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    gechecked BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    nAktiv BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0
 );
 
 CREATE TABLE pubRENBEDORAktuellStrasse (
@@ -179,9 +179,9 @@ CREATE TABLE pubRENBEDORAktuellStrasse (
     ArtikelExt TEXT COLLATE NOCASE,
     Ausgabedatum DATETIME,
     Ausserkraftdatum DATETIME,
-    vorhanden BIT NOT NULL DEFAULT 0,
-    gechecked BIT NOT NULL DEFAULT 0,
-    nAktiv BIT NOT NULL DEFAULT 0
+    vorhanden BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    gechecked BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    nAktiv BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0
 );
 
 CREATE TABLE pubRENBEDORAktuellSchiene (
@@ -195,7 +195,7 @@ CREATE TABLE pubRENBEDORAktuellSchiene (
     ArtikelExt TEXT COLLATE NOCASE,
     Ausgabedatum DATETIME,
     Ausserkraftdatum DATETIME,
-    vorhanden BIT NOT NULL DEFAULT 0,
-    gechecked BIT NOT NULL DEFAULT 0,
-    nAktiv BIT NOT NULL DEFAULT 0
+    vorhanden BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    gechecked BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+    nAktiv BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0
 );

@@ -93,13 +93,13 @@ Module modGetDriveInformation
     End Enum
 
     ''' <summary>
-    ''' Only the first two characters are used: "D:\" becomes "D:". A string shorter than two
-    ''' characters throws.
+    ''' A path with a drive letter is cut to its first two characters: "D:\" becomes "D:". A path
+    ''' without one (Linux: "/", "/media/cdrom") is passed whole.
     ''' </summary>
     Public Function GetDriveType(ByVal strDrive As String) As DriveType
         'Return value Enum
         'define string for getting WMI information
-        strDrive = "Win32_LogicalDisk='" & strDrive.Substring(0, 2) & "'"
+        strDrive = "Win32_LogicalDisk='" & If(strDrive.Contains(":"), strDrive.Substring(0, 2), strDrive) & "'"
         'get WMI object
         Dim driveObj As New ManagementObject(strDrive)
         'the possible drive types are described in the DriveType enumeration
