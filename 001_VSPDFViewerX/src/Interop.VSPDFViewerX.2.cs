@@ -10,7 +10,7 @@ namespace VSPDFViewerX
     /// its type library exactly or calls fail at runtime.
     /// </summary>
     [ComImport, Guid("BDF3E9D2-5F7A-4F4A-A914-7498C862EA6A"), TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FLicensed | TypeLibTypeFlags.FControl), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces("VSPDFViewerX.IVSPDFViewerEvents\0\0")]
-    public class VSPDFViewerClass : IVSPDFViewer, VSPDFViewer, IVSPDFViewerEvents_Event
+    public partial class VSPDFViewerClass : IVSPDFViewer, VSPDFViewer, IVSPDFViewerEvents_Event
     {
         /// <summary>
         /// Strings cross as BSTRs. The int result comes straight from the component; this code does

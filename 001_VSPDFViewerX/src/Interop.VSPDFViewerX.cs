@@ -477,47 +477,36 @@ namespace VSPDFViewerX
     /// Hidden, non-COM-visible delegates used by the managed event wrappers; each must keep the
     /// same parameter list and ref directions as its event method.
     /// </summary>
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     [ComVisible(false)]
     public delegate void IVSPDFViewerEvents_OnZoomChangedEventHandler();
     
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     [ComVisible(false)]
     public delegate void IVSPDFViewerEvents_OnClickEventHandler();
     
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     [ComVisible(false)]
     public delegate void IVSPDFViewerEvents_OnDblClickEventHandler();
     
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     [ComVisible(false)]
     public delegate void IVSPDFViewerEvents_OnKeyPressEventHandler([In()] [Out()] ref short Key);
     
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     [ComVisible(false)]
     public delegate void IVSPDFViewerEvents_OnPageChangeEventHandler();
     
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     [ComVisible(false)]
     public delegate void IVSPDFViewerEvents_OnOpenPasswordEventHandler([In()] [Out()] [MarshalAs(UnmanagedType.BStr)] ref string Password, [In()] [Out()] ref bool Cancel);
     
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     [ComVisible(false)]
     public delegate void IVSPDFViewerEvents_OnPrintProgressEventHandler([In()] int pageNumber, [In()] int totalPages);
     
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     [ComVisible(false)]
     public delegate void IVSPDFViewerEvents_OnHyperlinkEventHandler([In()] [MarshalAs(UnmanagedType.BStr)] string linkData, [In()] [Out()] ref bool Cancel);
     
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     [ComVisible(false)]
     public delegate void IVSPDFViewerEvents_OnContextPopupEventHandler([In()] int x, [In()] int y, [In()] [Out()] ref bool Handled);
     
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     [ComVisible(false)]
     public delegate void IVSPDFViewerEvents_OnCustomPaintEventHandler([In()] int paintDC);
     
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
     [ComVisible(false)]
     public delegate void IVSPDFViewerEvents_OnLinkLoadFileEventHandler([In()] [Out()] ref bool Handled, [In()] [MarshalAs(UnmanagedType.BStr)] string pdfFileName, [In()] [Out()] [MarshalAs(UnmanagedType.BStr)] ref string resultFileName, [In()] [Out()] [MarshalAs(UnmanagedType.IUnknown)] ref object resultStream);
 }

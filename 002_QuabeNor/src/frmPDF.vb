@@ -28,7 +28,7 @@ Public Class frmPDF
 						aktDrucker = PrintDocument1.PrinterSettings.PrinterName
 					End If
 					PDFViewer.printer.printerName = aktDrucker
-					PDFViewer.printer.printScaling = VSPDFViewerX.TxVSPDFPrintScaling.vsPDFPrintToPrintableArea
+					PDFViewer.printer.printScaling = VSPDFViewerX.TxVSPDFPrintScaling.TxVSPDFPrintScaling_FitPrinterMargins
 					bolAktDruck = True
 					Try
 						PDFViewer.printWithDialog(True)
@@ -43,16 +43,16 @@ Public Class frmPDF
 			Case "mnuBearbeitenSuchen"
 				System.Diagnostics.Process.Start("http://www.docs.example/default.aspx?loc=suchen")
 			Case "mnuAnzeigeOriginalgroesze"
-				Me.PDFViewer.ZoomMode = VSPDFViewerX.TxVSZoomMode.vsZoomActual
+				Me.PDFViewer.ZoomMode = VSPDFViewerX.TxVSZoomMode.zmActualSize
 			Case "mnuAnzeigeFenstergroesze"
-				Me.PDFViewer.ZoomMode = VSPDFViewerX.TxVSZoomMode.vsZoomPage
+				Me.PDFViewer.ZoomMode = VSPDFViewerX.TxVSZoomMode.zmFitPage
 			Case "mnuAnzeigeFensterbreite"
-				Me.PDFViewer.ZoomMode = VSPDFViewerX.TxVSZoomMode.vsZoomWidth
+				Me.PDFViewer.ZoomMode = VSPDFViewerX.TxVSZoomMode.zmFitWidth
 			Case "mnuAnzeigeZoomVergroeszern"
 				If CType(RTFUltraToolbarsManager.Tools("mnuAnzeigeZoomVergroeszern"), Infragistics.Win.UltraWinToolbars.StateButtonTool).Checked Then
-					Me.PDFViewer.ViewerTool = VSPDFViewerX.TxVSViewerTool.vsSelectArea
+					Me.PDFViewer.ViewerTool = VSPDFViewerX.TxVSViewerTool.VSVIEWERTOOL_Zoom
 				Else
-					Me.PDFViewer.ViewerTool = VSPDFViewerX.TxVSViewerTool.vsSelectText
+					Me.PDFViewer.ViewerTool = VSPDFViewerX.TxVSViewerTool.VSVIEWERTOOL_TextSelect
 				End If
 			Case "mnuAnzeigeZoomVergroeszern2"
 				ZoomPlus()
@@ -366,19 +366,19 @@ Public Class frmPDF
 	End Sub
 
 	Private Sub butNavFirst_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butNavFirst.Click
-		PDFViewer.navigate(VSPDFViewerX.TxVSPDFPageNavigation.vsFirstPage)
+		PDFViewer.navigate(VSPDFViewerX.TxVSPDFPageNavigation.VSVIEWERNAVIGATE_top)
 	End Sub
 
 	Private Sub butNavPrev_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butNavPrev.Click
-		PDFViewer.navigate(VSPDFViewerX.TxVSPDFPageNavigation.vsPreviousPage)
+		PDFViewer.navigate(VSPDFViewerX.TxVSPDFPageNavigation.VSVIEWERNAVIGATE_prior)
 	End Sub
 
 	Private Sub butNavNext_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butNavNext.Click
-		PDFViewer.navigate(VSPDFViewerX.TxVSPDFPageNavigation.vsNextPage)
+		PDFViewer.navigate(VSPDFViewerX.TxVSPDFPageNavigation.VSVIEWERNAVIGATE_next)
 	End Sub
 
 	Private Sub butNavLast_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butNavLast.Click
-		PDFViewer.navigate(VSPDFViewerX.TxVSPDFPageNavigation.vsLastPage)
+		PDFViewer.navigate(VSPDFViewerX.TxVSPDFPageNavigation.VSVIEWERNAVIGATE_last)
 	End Sub
 
 	Private Sub txtSeitenanzahl_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtSeitenanzahl.KeyPress
@@ -462,15 +462,15 @@ Public Class frmPDF
 	End Sub
 
 	Private Sub ZoomOriginal()
-		PDFViewer.ZoomMode = VSPDFViewerX.TxVSZoomMode.vsZoomActual
+		PDFViewer.ZoomMode = VSPDFViewerX.TxVSZoomMode.zmActualSize
 	End Sub
 
 	Private Sub ZoomFenster()
-		PDFViewer.ZoomMode = VSPDFViewerX.TxVSZoomMode.vsZoomPage
+		PDFViewer.ZoomMode = VSPDFViewerX.TxVSZoomMode.zmFitPage
 	End Sub
 
 	Private Sub ZoomFensterbreite()
-		PDFViewer.ZoomMode = VSPDFViewerX.TxVSZoomMode.vsZoomWidth
+		PDFViewer.ZoomMode = VSPDFViewerX.TxVSZoomMode.zmFitWidth
 	End Sub
 
 	Private Sub ZoomMinus()
