@@ -6,6 +6,7 @@ Imports System.Web.Services
 Imports System.Web.Services.Protocols
 Imports System.Xml.Serialization
 
+Namespace RENBEDORWebService
 
 <System.Diagnostics.DebuggerStepThroughAttribute(),  _
  System.ComponentModel.DesignerCategoryAttribute("code"),  _
@@ -239,3 +240,4 @@ Public Class CheckLizenzDetail
     
     Public strMeldung As String
 End Class
+End Namespace

@@ -462,7 +462,7 @@ Partial Public Class frmDBEingabe
                 Call frmErweiterteEingabe.ShowDialog(Me)
                 ' This form takes over whatever the extended dialog recorded, then closes no
                 ' matter how that dialog ended.
-                aktGeaendert = aktGeaendertErweitert
+                aktGeaendert.IDHaupt = aktGeaendertErweitert.IDHaupt
                 Me.Close()
         End Select
 
@@ -559,7 +559,7 @@ Partial Public Class frmDBEingabe
         frmErweiterteEingabe.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Call Me.Hide()
         Call frmErweiterteEingabe.ShowDialog(Me)
-        aktGeaendert = aktGeaendertErweitert
+        aktGeaendert.IDHaupt = aktGeaendertErweitert.IDHaupt
         Me.Close()
     End Sub
 End Class

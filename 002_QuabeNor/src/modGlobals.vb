@@ -10,7 +10,6 @@ Imports System.Management
 Module modGlobals
 
     '======== Allgemeines ========
-    Declare Function LockWindowUpdate Lib "user32" (ByVal hwndLock As Long) As Long
 
     ''' <summary>
     ''' Document folder. OpenPDF and OpenPDFSuchen append "\" and the file name to it.
