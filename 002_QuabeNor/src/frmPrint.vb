@@ -23,12 +23,18 @@ Public Class frmPrint
 
     Private Sub butDrucken_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butDrucken.Click
         Dim dlgDrucken As New PrintDialog
-        dlgDrucken.Document = c1Report.Document
-        dlgDrucken.UseEXDialog = True
-        If dlgDrucken.ShowDialog(Me) = DialogResult.OK Then
-            c1Report.Document.Print()
-        End If
-        dlgDrucken.Dispose()
+        Try
+            dlgDrucken.Document = c1Report.Document
+            dlgDrucken.UseEXDialog = True
+            If dlgDrucken.ShowDialog(Me) = DialogResult.OK Then
+                c1Report.Document.Print()
+            End If
+        Catch ex As Exception
+            ' For example no printer installed.
+            MsgBox(ex.Message)
+        Finally
+            dlgDrucken.Dispose()
+        End Try
     End Sub
 
     Private Sub butBeenden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butBeenden.Click

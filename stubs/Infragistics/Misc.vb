@@ -1,0 +1,69 @@
+' Stand-in for Infragistics.Win.Misc.UltraButton: a Windows Forms button that shows the image and
+' alignment of its Appearance.
+Imports System.Drawing
+Imports System.Windows.Forms
+
+Namespace Infragistics.Win.Misc
+
+    Public Class UltraButton
+        Inherits Button
+
+        Private _appearance As Appearance
+        Private _imageSize As Size = Size.Empty
+        Private _showFocusRect As Boolean = True
+
+        Public Property ButtonStyle As UIElementButtonStyle
+
+        Public Property Appearance As Appearance
+            Get
+                If _appearance Is Nothing Then Appearance = New Appearance
+                Return _appearance
+            End Get
+            Set(value As Appearance)
+                If _appearance IsNot Nothing Then RemoveHandler _appearance.Changed, AddressOf ApplyAppearance
+                _appearance = value
+                If _appearance IsNot Nothing Then AddHandler _appearance.Changed, AddressOf ApplyAppearance
+                ApplyAppearance(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Public Property ImageSize As Size
+            Get
+                Return _imageSize
+            End Get
+            Set(value As Size)
+                _imageSize = value
+                ApplyAppearance(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Public Property ShowFocusRect As Boolean
+            Get
+                Return _showFocusRect
+            End Get
+            Set(value As Boolean)
+                _showFocusRect = value
+                Invalidate()
+            End Set
+        End Property
+
+        Protected Overrides ReadOnly Property ShowFocusCues As Boolean
+            Get
+                Return _showFocusRect AndAlso MyBase.ShowFocusCues
+            End Get
+        End Property
+
+        Private Sub ApplyAppearance(sender As Object, e As EventArgs)
+            If _appearance Is Nothing Then Return
+            Dim img As Image = _appearance.Picture
+            If img IsNot Nothing AndAlso Not _imageSize.IsEmpty AndAlso img.Size <> _imageSize Then img = New Bitmap(img, _imageSize)
+            Image = img
+            ImageAlign = Global.Infragistics.Win.Appearance.ToContentAlignment(_appearance.ImageHAlign, _appearance.ImageVAlign)
+            TextAlign = Global.Infragistics.Win.Appearance.ToContentAlignment(_appearance.TextHAlign, _appearance.TextVAlign)
+            TextImageRelation = If(img Is Nothing, TextImageRelation.Overlay, TextImageRelation.ImageBeforeText)
+            If Not _appearance.ForeColor.IsEmpty Then ForeColor = _appearance.ForeColor
+            If Not _appearance.BackColor.IsEmpty Then BackColor = _appearance.BackColor
+        End Sub
+    End Class
+
+End Namespace
