@@ -4,7 +4,8 @@
 set -uo pipefail
 root=$(cd "$(dirname "$0")/.." && pwd)
 cd "$root"
-dotnet build QuabeNor.slnx -c Debug -nologo -v q || exit 1
+dotnet build QuabeNor.slnx -c Debug -nologo -v q -clp:ErrorsOnly || exit 1
+python3 002_QuabeNor/data/build.py > /dev/null || exit 1
 bin="$root/tests/QuabeNor.Tests/bin/Debug/net48"
 export MONO_IOMAP=all
 export MONO_REGISTRY_PATH=$(mktemp -d)

@@ -1,0 +1,79 @@
+Imports System.IO
+Imports System.Reflection
+Imports Microsoft.Win32
+
+' Test helpers: fresh copies of the sample data (002_QuabeNor/data/out, built by tests/run.sh), the
+' program's registry key cleared, and the program's modal dialogs answered while a job runs.
+Module TestUmgebung
+
+    Public ReadOnly DatenOut As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "002_QuabeNor", "data", "out"))
+
+    ''' <summary>Copies out/<name> (sample, server, CD) into a new folder and returns its path.</summary>
+    Public Function KopieDaten(Optional ByVal strName As String = "sample") As String
+        Dim strZiel As String = Path.Combine(Path.GetTempPath(), "quabenor-" & Guid.NewGuid.ToString("N"))
+        KopiereOrdner(Path.Combine(DatenOut, strName), strZiel)
+        Return strZiel
+    End Function
+
+    Private Sub KopiereOrdner(ByVal strQuelle As String, ByVal strZiel As String)
+        Directory.CreateDirectory(strZiel)
+        For Each strDatei In Directory.GetFiles(strQuelle)
+            File.Copy(strDatei, Path.Combine(strZiel, Path.GetFileName(strDatei)))
+        Next
+        For Each strOrdner In Directory.GetDirectories(strQuelle)
+            KopiereOrdner(strOrdner, Path.Combine(strZiel, Path.GetFileName(strOrdner)))
+        Next
+    End Sub
+
+    Public Sub RegistryLeeren()
+        Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\QuabeNor", False)
+    End Sub
+
+    ''' <summary>Runs a private or protected member of a form as its event would.</summary>
+    Public Function Rufe(ByVal objZiel As Object, ByVal strName As String, ParamArray args() As Object) As Object
+        Return objZiel.GetType.GetMethod(strName, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(objZiel, args)
+    End Function
+
+End Module
+
+''' <summary>
+''' Answers each modal dialog (message box or form) that opens while it lives, in turn: a DialogResult
+''' closes it with that result, an Action(Of Form) works it. Each dialog's text is kept in Meldungen.
+''' </summary>
+Public Class Dialoge
+    Implements IDisposable
+
+    Public ReadOnly Meldungen As New List(Of String)
+    Private ReadOnly Antworten As New Queue(Of Object)
+    Private ReadOnly Gesehen As New HashSet(Of Form)
+    Private WithEvents Uhr As New Timer With {.Interval = 50}
+
+    Public Sub New(ParamArray antworten() As Object)
+        For Each objAntwort In antworten
+            Me.Antworten.Enqueue(objAntwort)
+        Next
+        Uhr.Start()
+    End Sub
+
+    Private Sub Uhr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Uhr.Tick
+        For Each aktForm As Form In Application.OpenForms.Cast(Of Form).ToList
+            If aktForm.Modal AndAlso aktForm.Visible AndAlso Not Gesehen.Contains(aktForm) Then
+                Gesehen.Add(aktForm)
+                Dim feld = aktForm.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                Meldungen.Add(If(feld Is Nothing, aktForm.Text, CStr(feld.GetValue(aktForm))))
+                Dim objAntwort As Object = If(Antworten.Count > 0, Antworten.Dequeue, DialogResult.Cancel)
+                If TypeOf objAntwort Is DialogResult Then
+                    aktForm.DialogResult = CType(objAntwort, DialogResult)
+                Else
+                    CType(objAntwort, Action(Of Form))(aktForm)
+                End If
+                Exit For
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Uhr.Dispose()
+    End Sub
+
+End Class
