@@ -97,34 +97,34 @@ Partial Public Class frmHaupt
 
 
             Case "mnuRENBEDORHomepage"
-                System.Diagnostics.Process.Start("http://www.verband.example/")
+                System.Diagnostics.Process.Start("xdg-open", "http://www.verband.example/")
 
             Case "mnuRENBEDORNewsletter"
-                System.Diagnostics.Process.Start("http://www.verband.example/default.aspx?loc=newsletter")
+                System.Diagnostics.Process.Start("xdg-open", "http://www.verband.example/default.aspx?loc=newsletter")
 
             Case "mnuRENBEDORShop"
-                System.Diagnostics.Process.Start("http://www.verband.example/default.aspx?loc=shop")
+                System.Diagnostics.Process.Start("xdg-open", "http://www.verband.example/default.aspx?loc=shop")
 
             Case "mnuRENBEDORVeranstaltungen"
-                System.Diagnostics.Process.Start("http://www.verband.example/default.aspx?loc=veranstaltungen")
+                System.Diagnostics.Process.Start("xdg-open", "http://www.verband.example/default.aspx?loc=veranstaltungen")
 
             Case "mnuRENBEDORPublikationen"
-                System.Diagnostics.Process.Start("http://www.verband.example/default.aspx?loc=publikationen")
+                System.Diagnostics.Process.Start("xdg-open", "http://www.verband.example/default.aspx?loc=publikationen")
 
             Case "mnuRENBEDORKontakt"
-                System.Diagnostics.Process.Start("http://www.verband.example/default.aspx?loc=kontakt")
+                System.Diagnostics.Process.Start("xdg-open", "http://www.verband.example/default.aspx?loc=kontakt")
 
             Case "mnuRENBEDOROrganisation"
-                System.Diagnostics.Process.Start("http://www.verband.example/default.aspx?loc=organisation")
+                System.Diagnostics.Process.Start("xdg-open", "http://www.verband.example/default.aspx?loc=organisation")
 
             Case "mnuRENBEDORSuchen"
-                System.Diagnostics.Process.Start("http://www.verband.example/default.aspx?loc=suchen")
+                System.Diagnostics.Process.Start("xdg-open", "http://www.verband.example/default.aspx?loc=suchen")
 
             Case "butRENBEDORAuthentischeInterpretationen"
-                System.Diagnostics.Process.Start("http://www.verband.example/default.aspx?loc=publikationen")
+                System.Diagnostics.Process.Start("xdg-open", "http://www.verband.example/default.aspx?loc=publikationen")
 
             Case "butRENBEDOREisenbahnwesen"
-                System.Diagnostics.Process.Start("http://www.verband.example/default.aspx?loc=shop")
+                System.Diagnostics.Process.Start("xdg-open", "http://www.verband.example/default.aspx?loc=shop")
 
             Case "mnuDatenUpdateOnline"
                 openLokalWebUpdate()
@@ -147,7 +147,7 @@ Partial Public Class frmHaupt
             Case "mnuHilfeAGB"
                 OpenAGBPDF(Me, False)
             Case "mnuHilfeAngebotAbokunden"
-                System.Diagnostics.Process.Start("http://www.verband.example/default.aspx?loc=aboservice")
+                System.Diagnostics.Process.Start("xdg-open", "http://www.verband.example/default.aspx?loc=aboservice")
 
             Case "mnuHilfeHilfe"
                 OpenHilfePDF(Me, False)

@@ -41,7 +41,7 @@ Public Class frmPDF
 					aktDrucker = PDFViewer.printer.printerName
 				End If
 			Case "mnuBearbeitenSuchen"
-				System.Diagnostics.Process.Start("http://www.docs.example/default.aspx?loc=suchen")
+				System.Diagnostics.Process.Start("xdg-open", "http://www.docs.example/default.aspx?loc=suchen")
 			Case "mnuAnzeigeOriginalgroesze"
 				Me.PDFViewer.ZoomMode = VSPDFViewerX.TxVSZoomMode.zmActualSize
 			Case "mnuAnzeigeFenstergroesze"
@@ -266,7 +266,7 @@ Public Class frmPDF
 						BVONummer = datei.Substring(0, InStr(datei, "_"))
 					End If
 					If System.IO.File.Exists(BVOpfad) Then
-						Process.Start(BVOpfad)
+						Process.Start("xdg-open", BVOpfad)
 					Else
 						strDatei2laden = ""
 						files = System.IO.Directory.GetFiles(BVOdatei, BVONummer & "*.cdr")
@@ -275,7 +275,7 @@ Public Class frmPDF
 						Next
 
 						If System.IO.File.Exists(strDatei2laden) Then
-							Process.Start(strDatei2laden)
+							Process.Start("xdg-open", strDatei2laden)
 						Else
 							System.Windows.Forms.MessageBox.Show("Die gewünschte Datei konnte nicht gefunden werden!", "RVS Reader", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
 						End If
@@ -319,7 +319,7 @@ Public Class frmPDF
 						BVODatei = strSYSDBPfad & "\"
 
 						If System.IO.File.Exists(BVOPfad) Then
-							Process.Start(BVOPfad)
+							Process.Start("xdg-open", BVOPfad)
 						End If
 
 					Case "URI"
@@ -333,7 +333,7 @@ Public Class frmPDF
 						Dim uriLink As Uri = Nothing
 						If Uri.TryCreate(strDateiName, UriKind.Absolute, uriLink) AndAlso _
 						   (uriLink.Scheme = Uri.UriSchemeHttp OrElse uriLink.Scheme = Uri.UriSchemeHttps OrElse uriLink.Scheme = Uri.UriSchemeFtp) Then
-							Process.Start(uriLink.AbsoluteUri)
+							Process.Start("xdg-open", uriLink.AbsoluteUri)
 						End If
 
 					Case "GOTO"

@@ -21,7 +21,7 @@ Public Class frmRENBEDORAktuellSchiene
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         ' Opens a deeper page than the label text shows, through the default URL handler; a
         ' failure to start it is not caught here.
-        System.Diagnostics.Process.Start("http://www.eurailpress.com/zeitschriften/zeitschrift_ausgabe.php3?id=23")
+        System.Diagnostics.Process.Start("xdg-open", "http://www.eurailpress.com/zeitschriften/zeitschrift_ausgabe.php3?id=23")
     End Sub
 
 End Class

@@ -22,6 +22,6 @@ Public Class frmRENBEDORAktuellStraße
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         ' Opens a deeper page than the label text shows, through the default URL handler; a
         ' failure to start it is not caught here.
-        System.Diagnostics.Process.Start("http://www.kirschbaum.de/index2.php?selection=zeitschriften")
+        System.Diagnostics.Process.Start("xdg-open", "http://www.kirschbaum.de/index2.php?selection=zeitschriften")
     End Sub
 End Class

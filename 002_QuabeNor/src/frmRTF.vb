@@ -28,7 +28,7 @@ Public Class frmRTF
     End Sub
 
     Private Sub txtRTF_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles txtRTF.LinkClicked
-        System.Diagnostics.Process.Start(e.LinkText)
+        System.Diagnostics.Process.Start("xdg-open", e.LinkText)
     End Sub
 #End Region
 
