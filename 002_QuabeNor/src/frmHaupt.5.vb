@@ -112,7 +112,7 @@ Partial Public Class frmHaupt
                     dtpStichtag.Value = Now
                     bolAufbau = False
                 Else
-                    If datPUBLizenzStichtag < Now Then
+                    If dtpStichtag.Value > datPUBLizenzStichtag Then
                         MsgBox("Der Stichtag darf nicht nach dem Gültigkeitsdatum der Lizenz " & CType(datPUBLizenzStichtag, String) & " liegen!", MsgBoxStyle.Information)
                         bolAufbau = True
                         dtpStichtag.Value = datPUBLizenzStichtag
