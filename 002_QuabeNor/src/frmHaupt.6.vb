@@ -279,10 +279,8 @@ Partial Public Class frmHaupt
                 newDataRow.EndEdit()
                 dtPrint.Rows.Add(newDataRow)
 
-                ' The empty filter returns every row of dtProduktgruppenArtikelgruppenArtikel,
-                ' sorted by Bezeichnung. So under each group heading the full article list is
-                ' added again.
-                For Each aktArtikelRow In dtProduktgruppenArtikelgruppenArtikel.Select("", "Bezeichnung")
+                ' The articles of this group, sorted by Bezeichnung.
+                For Each aktArtikelRow In dtProduktgruppenArtikelgruppenArtikel.Select("IDArtikelgruppe = '" & aktPGRow("IDArtikelgruppe") & "'", "Bezeichnung")
                     'uns auch die Anlagen nach der Sortierung ausgeben
                     newDataRow = dtPrint.NewRow
                     newDataRow.BeginEdit()
