@@ -9,13 +9,14 @@ python3 002_QuabeNor/data/build.py > /dev/null || exit 1
 bin="$root/tests/QuabeNor.Tests/bin/Debug/net48"
 export MONO_IOMAP=all
 export MONO_REGISTRY_PATH=$(mktemp -d)
+out=$(mktemp)
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-xvfb-run -a mono "$runner" "$bin/QuabeNor.Tests.dll" -noshadow -parallel none | tee /tmp/xunit.out
+xvfb-run -a mono "$runner" "$bin/QuabeNor.Tests.dll" -noshadow -parallel none | tee "$out"
 rc=${PIPESTATUS[0]}
-total=$(grep -oE "Total: [0-9]+" /tmp/xunit.out | tail -1 | grep -oE "[0-9]+")
-failed=$(grep -oE "Failed: [0-9]+" /tmp/xunit.out | tail -1 | grep -oE "[0-9]+")
-errors=$(grep -oE "Errors: [0-9]+" /tmp/xunit.out | tail -1 | grep -oE "[0-9]+")
-skipped=$(grep -oE "Skipped: [0-9]+" /tmp/xunit.out | tail -1 | grep -oE "[0-9]+")
+total=$(grep -oE "Total: [0-9]+" "$out" | tail -1 | grep -oE "[0-9]+")
+failed=$(grep -oE "Failed: [0-9]+" "$out" | tail -1 | grep -oE "[0-9]+")
+errors=$(grep -oE "Errors: [0-9]+" "$out" | tail -1 | grep -oE "[0-9]+")
+skipped=$(grep -oE "Skipped: [0-9]+" "$out" | tail -1 | grep -oE "[0-9]+")
 total=${total:-0}; failed=$(( ${failed:-0} + ${errors:-0} )); skipped=${skipped:-0}
 echo "$(( total - failed - skipped )) passed, $failed failed"
 [ "$rc" -eq 0 ] && [ "$total" -gt 0 ]
