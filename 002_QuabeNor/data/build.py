@@ -6,12 +6,11 @@
 OUTDIR/sample     the sample data folder: RENBEDOR.fgd, FSVIG.fgd, FSVIS.fgd and the files
 OUTDIR/CD/Daten   a data CD: the sample data plus the update rows, no licences
 OUTDIR/server     a LAN server data folder: the sample data plus the update rows and its licences
-OUTDIR/fgp        the plain PDF of the .fgp document (STR_1.1.2.2_v1.fgp is made from it by the
-                  program's own DoEncrypt into each of the three folders; it is not written here)
 
 The .fgd files are SQLite databases. The PDFs are written here from the page index (FSVIS), one
 page per index row; the equivalence lists and the printable contents come from the catalogue.
-OUTDIR/sample, OUTDIR/CD, OUTDIR/server and OUTDIR/fgp are replaced on every run.
+The .fgp documents are copied from files/ (each made once by the program's own DoEncrypt).
+OUTDIR/sample, OUTDIR/CD and OUTDIR/server are replaced on every run.
 """
 import os
 import shutil
@@ -185,7 +184,7 @@ def chunks(lines, size=48):
 
 # ---------------------------------------------------------------------------------------------
 
-def write_files(folder, fgp_dir):
+def write_files(folder):
     con = sqlite3.connect(os.path.join(folder, "RENBEDOR.fgd"))
     seiten = sqlite3.connect(os.path.join(folder, "FSVIS.fgd"))
 
@@ -206,8 +205,8 @@ def write_files(folder, fgp_dir):
         if ext == ".pdf":
             write_pdf(os.path.join(folder, datei), title, [wrap(t) for t in texts], links=(id_ == LINK_DOC))
         elif ext == ".fgp":
-            # the program's DoEncrypt makes the .fgp from this plain PDF
-            write_pdf(os.path.join(fgp_dir, os.path.splitext(datei)[0] + ".pdf"), title, [wrap(t) for t in texts])
+            # made once from this document's PDF by the program's own DoEncrypt
+            shutil.copy(os.path.join(HERE, "files", datei), os.path.join(folder, datei))
         else:
             with open(os.path.join(folder, datei), "w", encoding="utf-8", newline="\r\n") as f:
                 f.write(title + "\n\n" + "\n".join(texts) + "\n")
@@ -246,15 +245,13 @@ def write_files(folder, fgp_dir):
 
 def main():
     out = os.path.abspath(sys.argv[1] if len(sys.argv) > 1 else os.path.join(HERE, "out"))
-    for sub in ("sample", "CD", "server", "fgp"):
+    for sub in ("sample", "CD", "server"):
         shutil.rmtree(os.path.join(out, sub), ignore_errors=True)
-    fgp_dir = os.path.join(out, "fgp")
-    os.makedirs(fgp_dir)
     for sub, files in FOLDERS.items():
         folder = os.path.join(out, sub)
         os.makedirs(folder)
         build_databases(folder, files)
-        write_files(folder, fgp_dir)
+        write_files(folder)
     print("Sample data built in " + out)
 
 
