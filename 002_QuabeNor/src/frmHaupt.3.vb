@@ -502,7 +502,7 @@ Partial Public Class frmHaupt
 
         aktNode = tvInhalt.Nodes.Add("1")
         With aktNode
-            .Text = Me.cmbIDProduktgruppe.SelectedText & " Inhaltsverzeichnis"
+            .Text = Me.cmbIDProduktgruppe.Text & " Inhaltsverzeichnis"
             .Tag = "I"
             .Override.NodeDoubleClickAction = NodeDoubleClickAction.ToggleExpansion
             .Override.NodeAppearance.FontData.SizeInPoints = 10
