@@ -255,13 +255,13 @@ Public Class frmPDF
 					If InStr(LinkName, "\") > 0 Then
 						spath = LinkName.Substring(0, InStrRev(LinkName, "\") - 1)
 						datei = LinkName.Substring(InStrRev(LinkName, "\"), LinkName.Length - InStrRev(LinkName, "\"))
-						BVOpfad = strSYSDBPfad & "\" & datei
+						BVOpfad = System.IO.Path.Combine(strSYSDBPfad, datei)
 						BVOdatei = strSYSDBPfad & "\"
 						BVONummer = datei.Substring(0, InStr(datei, "_"))
 					Else
 						spath = ""
 						datei = LinkName
-						BVOpfad = strSYSDBPfad & "\" & datei
+						BVOpfad = System.IO.Path.Combine(strSYSDBPfad, datei)
 						BVOdatei = strSYSDBPfad & "\"
 						BVONummer = datei.Substring(0, InStr(datei, "_"))
 					End If
@@ -315,7 +315,7 @@ Public Class frmPDF
 						If InStr(strDateiName, "\") > 0 Then
 							strDateiName = strDateiName.Substring(InStrRev(strDateiName, "\"), strDateiName.Length - InStrRev(strDateiName, "\"))
 						End If
-						BVOPfad = strSYSDBPfad & "\" & strDateiName
+						BVOPfad = System.IO.Path.Combine(strSYSDBPfad, strDateiName)
 						BVODatei = strSYSDBPfad & "\"
 
 						If System.IO.File.Exists(BVOPfad) Then

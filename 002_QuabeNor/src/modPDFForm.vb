@@ -46,7 +46,7 @@ Module modPDFForm
 				Next 
 				
 				strCompPath = System.Windows.Forms.Application.ExecutablePath
-				strPDFPfad = strSYSDBPfad & "\" & strPDFName
+				strPDFPfad = System.IO.Path.Combine(strSYSDBPfad, strPDFName)
 				
 				If System.IO.File.Exists(strPDFPfad) = True Then
 					
