@@ -52,6 +52,8 @@ Public Class Dialoge
         For Each objAntwort In antworten
             Me.Antworten.Enqueue(objAntwort)
         Next
+        ' a dialog already open (one whose answer creates this) is not one of its dialogs
+        Gesehen.UnionWith(Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal))
         Uhr.Start()
     End Sub
 
