@@ -29,6 +29,30 @@ Module TestUmgebung
         Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\QuabeNor", False)
     End Sub
 
+    ''' <summary>
+    ''' Sends what the program hands to other programs into a new log, one line each: the browser
+    ''' stand-in first on PATH (xdg-open), and .txt associated with the viewer stand-in in the
+    ''' registry (stubs/Registry/setup.sh). Returns the log's path.
+    ''' </summary>
+    Public Function AussenLog() As String
+        Dim strStubs As String = Path.GetFullPath(Path.Combine(DatenOut, "..", "..", "..", "stubs"))
+        Dim strLog As String = Path.GetTempFileName()
+        Environment.SetEnvironmentVariable("STUB_BROWSER_LOG", strLog)
+        Environment.SetEnvironmentVariable("STUB_VIEWER_LOG", strLog)
+        Environment.SetEnvironmentVariable("PATH", Path.Combine(strStubs, "Browser", "xdg") & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sh", Path.Combine(strStubs, "Registry", "setup.sh") & " " & Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH")) With {.UseShellExecute = False}).WaitForExit()
+        Return strLog
+    End Function
+
+    ''' <summary>The log's lines once it holds intZeilen of them (the programs run on their own; 10 s at most).</summary>
+    Public Function AussenZeilen(ByVal strLog As String, ByVal intZeilen As Integer) As String()
+        Dim datBis As Date = Now.AddSeconds(10)
+        While File.ReadAllLines(strLog).Length < intZeilen AndAlso Now < datBis
+            Threading.Thread.Sleep(100)
+        End While
+        Return File.ReadAllLines(strLog)
+    End Function
+
     ''' <summary>Runs a private or protected member of a form as its event would.</summary>
     Public Function Rufe(ByVal objZiel As Object, ByVal strName As String, ParamArray args() As Object) As Object
         Return objZiel.GetType.GetMethod(strName, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(objZiel, args)
