@@ -276,7 +276,7 @@ Module modUpdateWebStart
             'Aktuelles Stichdatum für die anzufordernden Updates bestimmen
             If theLizenzDetail.strMeldung <> "" Then
                 'Bei der Verbindungsaufnahme ist ein Fehler oder eine Meldung aufgetreten.
-                frmAktLokalWebUpdate.txtLog.Text = CStr(Now) & " Serverabfrage wurde mit der Meldung" & vbCrLf & vbCrLf & theLizenzDetail.strMeldung & vbCrLf & vbCrLf & "beendet!" & frmAktLokalWebUpdate.txtLog.Text
+                frmAktLokalWebUpdate.txtLog.Text = CStr(Now) & " Serverabfrage wurde mit der Meldung" & vbCrLf & vbCrLf & theLizenzDetail.strMeldung & vbCrLf & vbCrLf & "beendet!" & vbCrLf & frmAktLokalWebUpdate.txtLog.Text
                 frmAktLokalWebUpdate.pgbGesamt.Text = "Serverabfrage wurde mit einer Meldung beendet (siehe Details)!"
                 frmAktLokalWebUpdate.pgbGesamt.Value = 5
                 Application.DoEvents()
@@ -303,7 +303,7 @@ Module modUpdateWebStart
             frmAktLokalWebUpdate.Refresh()
             If theUpdateDetail.strMeldung <> "" Then
                 'Bei der Verbindungsaufnahme ist ein Fehler oder eine Meldung aufgetreten.
-                frmAktLokalWebUpdate.txtLog.Text = CStr(Now) & " Serverabfrage wurde mit der Meldung" & vbCrLf & vbCrLf & theUpdateDetail.strMeldung & vbCrLf & vbCrLf & "beendet!" & frmAktLokalWebUpdate.txtLog.Text
+                frmAktLokalWebUpdate.txtLog.Text = CStr(Now) & " Serverabfrage wurde mit der Meldung" & vbCrLf & vbCrLf & theUpdateDetail.strMeldung & vbCrLf & vbCrLf & "beendet!" & vbCrLf & frmAktLokalWebUpdate.txtLog.Text
                 frmAktLokalWebUpdate.pgbGesamt.Text = "Serverabfrage wurde mit einer Meldung beendet (siehe Details)!"
                 frmAktLokalWebUpdate.pgbGesamt.Value = 5
                 Application.DoEvents()
