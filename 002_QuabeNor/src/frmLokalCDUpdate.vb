@@ -196,7 +196,7 @@ Public Class frmLokalCDUpdate
 
                 '## Mehr als ein Verzeichnis voanden, dann nachfragen
             ElseIf intZähler > 1 Then
-                If MsgBox("Sie müssen die Daten-CD-ROM selber ausählen, da zu viele mögliche Quellen vorhanden sind." & vbCrLf & vbCrLf & _
+                If MsgBox("Sie müssen die Daten-CD-ROM selber auswählen, da zu viele mögliche Quellen vorhanden sind." & vbCrLf & vbCrLf & _
                 "Möchten Sie dies tun?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = vbYes Then
 
                     'Datei-Öffnen
@@ -223,7 +223,7 @@ Public Class frmLokalCDUpdate
                 End If
 
             Else
-                If MsgBox("Sie müssen den Datenpfad selber ausählen, da keine Quelle gefunden werden konnte." & vbCrLf & vbCrLf & _
+                If MsgBox("Sie müssen den Datenpfad selber auswählen, da keine Quelle gefunden werden konnte." & vbCrLf & vbCrLf & _
                 "Möchten Sie dies tun?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = vbYes Then
 
                     'Datei-Öffnen
