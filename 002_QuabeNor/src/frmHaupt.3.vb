@@ -439,7 +439,7 @@ Partial Public Class frmHaupt
 
         ' Closes every open child window before the data tables are replaced.
         For Each frmAllChildrenTmp In Me.MdiChildren
-            frmAllChildrenTmp.Close()
+            frmAllChildrenTmp.Dispose()
         Next
 
         dtPubInhaltsverzeichnis.Clear()

@@ -97,7 +97,6 @@ Public Class UpdateTests
             Using aktService As New RENBEDORService With {.Url = aktLieferung.strUrl}
                 WriteUpdateServerClient(dsClientUp, frmWeb, aktService, Now, GetLetzterStichtag(Now), "", "", "", "", "", "")
             End Using
-            Console.WriteLine(frmWeb.txtLog.Text)
         End Using
         PruefeUpdate(strLokal, strServer)
         Assert.Contains("07/2024", Seitenindex(strLokal, "PV-1.1.1.2-1"))
@@ -124,13 +123,15 @@ Public Class UpdateTests
                 Rufe(aktFrmHaupt, "openLokalCDUpdate")
                 lstMeldungen = aktDialoge.Meldungen
             End Using
+            ' Closing reloads the main window: its data and windows cleared, then loaded again (the
+            ' reload's licence check refuses the sample licence).
+            Assert.Empty(aktFrmHaupt.MdiChildren)
         End Using
         Assert.Contains("Es sind Updates verfügbar", strLog)
         Assert.StartsWith(Now.ToShortDateString, strLog)
         Assert.Contains("Updatevorgang beendet", strLog.Split({vbCrLf}, StringSplitOptions.None)(0))
         PruefeUpdate(strLokal, strCD)
         Assert.Contains("07/2024", Seitenindex(strLokal, "PV-1.1.1.2-1"))
-        ' Closing reloads the main window's data (the reload's licence check refuses the sample licence again).
         Assert.Contains(lstMeldungen, Function(m) m.Contains("Lizenz"))
     End Sub
 
