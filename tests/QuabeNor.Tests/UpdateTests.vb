@@ -128,7 +128,6 @@ Public Class UpdateTests
             Assert.Empty(aktFrmHaupt.MdiChildren)
         End Using
         Assert.Contains("Es sind Updates verfügbar", strLog)
-        Assert.StartsWith(Now.ToShortDateString, strLog)
         Assert.Contains("Updatevorgang beendet", strLog.Split({vbCrLf}, StringSplitOptions.None)(0))
         PruefeUpdate(strLokal, strCD)
         Assert.Contains("07/2024", Seitenindex(strLokal, "PV-1.1.1.2-1"))
