@@ -439,7 +439,7 @@ Partial Public Class frmHaupt
 
         ' Closes every open child window before the data tables are replaced.
         For Each frmAllChildrenTmp In Me.MdiChildren
-            frmAllChildrenTmp.Close()
+            frmAllChildrenTmp.Dispose()
         Next
 
         dtPubInhaltsverzeichnis.Clear()
@@ -502,7 +502,7 @@ Partial Public Class frmHaupt
 
         aktNode = tvInhalt.Nodes.Add("1")
         With aktNode
-            .Text = Me.cmbIDProduktgruppe.SelectedText & " Inhaltsverzeichnis"
+            .Text = Me.cmbIDProduktgruppe.Text & " Inhaltsverzeichnis"
             .Tag = "I"
             .Override.NodeDoubleClickAction = NodeDoubleClickAction.ToggleExpansion
             .Override.NodeAppearance.FontData.SizeInPoints = 10
