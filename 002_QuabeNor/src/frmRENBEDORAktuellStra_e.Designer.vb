@@ -76,7 +76,7 @@ Partial Class frmRENBEDORAktuellStraße
         Me.LinkLabel2.LinkColor = System.Drawing.Color.FromArgb(CType(CType(141, Byte), Integer), CType(CType(147, Byte), Integer), CType(CType(150, Byte), Integer))
         Me.LinkLabel2.Location = New System.Drawing.Point(8, 208)
         Me.LinkLabel2.Name = "LinkLabel2"
-        Me.LinkLabel2.Size = New System.Drawing.Size(328, 16)
+        Me.LinkLabel2.Size = New System.Drawing.Size(328, 18)
         Me.LinkLabel2.TabIndex = 73
         Me.LinkLabel2.TabStop = True
         Me.LinkLabel2.Text = "Internet: http://www.kirschbaum.de"
