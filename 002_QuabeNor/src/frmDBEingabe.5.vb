@@ -248,9 +248,10 @@ Partial Public Class frmDBEingabe
 					objUpdate.StartPosition = FormStartPosition.CenterParent
 					objUpdate.ShowDialog()
 					objUpdate.Dispose()
-					' The offline path is set once the copy dialog closes. chkOffline is left as
-					' it is here.
+					' The offline path is set once the copy dialog closes, and chkOffline is set
+					' as in the compare branch, which the offline save demands.
 					txtPfadOffline.Text = strPfad
+					chkOffline.Checked = True
 
 				End If
 			End If

@@ -34,6 +34,23 @@ Module TestUmgebung
         Return objZiel.GetType.GetMethod(strName, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(objZiel, args)
     End Function
 
+    ''' <summary>
+    ''' Answers a folder dialog (FolderBrowserDialog) or a file dialog (OpenFileDialog) with strPfad, as
+    ''' the user picks the folder or types the file name and confirms. For Dialoge.
+    ''' </summary>
+    Public Function WaehlePfad(ByVal strPfad As String) As Action(Of Form)
+        Return Sub(aktForm As Form)
+                   Dim objDialog As Object = aktForm.GetType.GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(aktForm)
+                   If TypeOf objDialog Is FileDialog Then
+                       CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(objDialog), ComboBox).Text = strPfad
+                       CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(objDialog), Button).PerformClick()
+                   Else
+                       GetType(FolderBrowserDialog).GetField("selectedPath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(objDialog, strPfad)
+                       aktForm.DialogResult = DialogResult.OK
+                   End If
+               End Sub
+    End Function
+
 End Module
 
 ''' <summary>
