@@ -26,7 +26,9 @@ Module TestUmgebung
     End Sub
 
     Public Sub RegistryLeeren()
-        Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\QuabeNor", False)
+        ' Spelled as the program spells it: Mono keeps a key's values per spelling, and another
+        ' spelling would leave the program's view of the key as it was.
+        Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\\QuabeNor", False)
     End Sub
 
     ''' <summary>Runs a private or protected member of a form as its event would.</summary>
@@ -49,6 +51,14 @@ Module TestUmgebung
                        aktForm.DialogResult = DialogResult.OK
                    End If
                End Sub
+    End Function
+
+    ''' <summary>
+    ''' Works a dialog of type T for Dialoge from the dialog's own message loop, so that the dialogs
+    ''' it opens in turn are answered too (Mono's timer does not tick inside its own handler).
+    ''' </summary>
+    Public Function Spaeter(Of T As Form)(ByVal aktAktion As Action(Of T)) As Action(Of Form)
+        Return Sub(aktForm As Form) aktForm.BeginInvoke(New MethodInvoker(Sub() aktAktion(CType(aktForm, T))))
     End Function
 
 End Module
