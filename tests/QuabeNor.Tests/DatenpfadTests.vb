@@ -17,8 +17,11 @@ Public Class DatenpfadTests
     ''' <summary>Lets frmFileCopy copy (its Activated) and closes it with its button.</summary>
     Friend Shared ReadOnly Kopieren As Action(Of Form) =
         Sub(aktForm As Form)
-            Rufe(aktForm, "frmFileCopy_Activated", aktForm, EventArgs.Empty)
-            aktForm.Close()
+            Try
+                Rufe(aktForm, "frmFileCopy_Activated", aktForm, EventArgs.Empty)
+            Finally
+                aktForm.Close()
+            End Try
         End Sub
 
     Private Shared Function LeererOrdner() As String

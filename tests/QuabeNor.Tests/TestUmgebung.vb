@@ -55,10 +55,18 @@ Module TestUmgebung
 
     ''' <summary>
     ''' Works a dialog of type T for Dialoge from the dialog's own message loop, so that the dialogs
-    ''' it opens in turn are answered too (Mono's timer does not tick inside its own handler).
+    ''' it opens in turn are answered too (Mono's timer does not tick inside its own handler). A dialog
+    ''' that the work leaves open is closed, so that a failing test does not hang.
     ''' </summary>
     Public Function Spaeter(Of T As Form)(ByVal aktAktion As Action(Of T)) As Action(Of Form)
-        Return Sub(aktForm As Form) aktForm.BeginInvoke(New MethodInvoker(Sub() aktAktion(CType(aktForm, T))))
+        Return Sub(aktForm As Form) aktForm.BeginInvoke(New MethodInvoker(
+            Sub()
+                Try
+                    aktAktion(CType(aktForm, T))
+                Finally
+                    If Not aktForm.IsDisposed AndAlso aktForm.Visible Then aktForm.Close()
+                End Try
+            End Sub))
     End Function
 
 End Module
