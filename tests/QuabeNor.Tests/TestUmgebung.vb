@@ -26,7 +26,9 @@ Module TestUmgebung
     End Sub
 
     Public Sub RegistryLeeren()
-        Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\QuabeNor", False)
+        ' Spelled as the program spells it: Mono keeps a key's values per spelling, and another
+        ' spelling would leave the program's view of the key as it was.
+        Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\\QuabeNor", False)
     End Sub
 
     ''' <summary>
@@ -56,6 +58,39 @@ Module TestUmgebung
     ''' <summary>Runs a private or protected member of a form as its event would.</summary>
     Public Function Rufe(ByVal objZiel As Object, ByVal strName As String, ParamArray args() As Object) As Object
         Return objZiel.GetType.GetMethod(strName, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(objZiel, args)
+    End Function
+
+    ''' <summary>
+    ''' Answers a folder dialog (FolderBrowserDialog) or a file dialog (OpenFileDialog) with strPfad, as
+    ''' the user picks the folder or types the file name and confirms. For Dialoge.
+    ''' </summary>
+    Public Function WaehlePfad(ByVal strPfad As String) As Action(Of Form)
+        Return Sub(aktForm As Form)
+                   Dim objDialog As Object = aktForm.GetType.GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(aktForm)
+                   If TypeOf objDialog Is FileDialog Then
+                       CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(objDialog), ComboBox).Text = strPfad
+                       CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(objDialog), Button).PerformClick()
+                   Else
+                       GetType(FolderBrowserDialog).GetField("selectedPath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(objDialog, strPfad)
+                       aktForm.DialogResult = DialogResult.OK
+                   End If
+               End Sub
+    End Function
+
+    ''' <summary>
+    ''' Works a dialog of type T for Dialoge from the dialog's own message loop, so that the dialogs
+    ''' it opens in turn are answered too (Mono's timer does not tick inside its own handler). A dialog
+    ''' that the work leaves open is closed, so that a failing test does not hang.
+    ''' </summary>
+    Public Function Spaeter(Of T As Form)(ByVal aktAktion As Action(Of T)) As Action(Of Form)
+        Return Sub(aktForm As Form) aktForm.BeginInvoke(New MethodInvoker(
+            Sub()
+                Try
+                    aktAktion(CType(aktForm, T))
+                Finally
+                    If Not aktForm.IsDisposed AndAlso aktForm.Visible Then aktForm.Close()
+                End Try
+            End Sub))
     End Function
 
 End Module
