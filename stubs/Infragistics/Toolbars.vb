@@ -130,7 +130,8 @@ Namespace Infragistics.Win.UltraWinToolbars
             Dim img As Image = props.AppearancesSmall.Appearance.Picture
             If img IsNot Nothing Then item.Image = img
             If Not inMenu AndAlso img IsNot Nothing Then item.DisplayStyle = ToolStripItemDisplayStyle.Image
-            If Not TypeOf root Is PopupMenuTool Then AddHandler item.Click, Sub(s, e) OnToolClick(root)
+            ' A hidden tool does nothing, also not through its shortcut (the menu item keeps it while hidden).
+            If Not TypeOf root Is PopupMenuTool Then AddHandler item.Click, Sub(s, e) If props.Visible Then OnToolClick(root)
             props.Attach(item)
             items.Add(item)
             If TypeOf root Is StateButtonTool Then DirectCast(root, StateButtonTool).ShowChecked()
