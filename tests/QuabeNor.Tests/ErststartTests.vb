@@ -1,3 +1,4 @@
+Imports System.Diagnostics
 Imports System.IO
 Imports System.Reflection
 
@@ -8,6 +9,7 @@ Public Class ErststartTests
     ''' <summary>Runs the start-up of frmHaupt (its first Activated) and answers its dialogs.</summary>
     Private Function Starte(ByVal aktFrmHaupt As frmHaupt, ParamArray antworten() As Object) As List(Of String)
         dblSoftwareVersion = 1.0
+        KeineZweiteInstanz()
         aktFrmHaupt.Show()
         Using aktDialoge As New Dialoge(antworten)
             Rufe(aktFrmHaupt, "frmHaupt_Activated", aktFrmHaupt, EventArgs.Empty)
@@ -112,6 +114,31 @@ Public Class ErststartTests
             Assert.StartsWith("Es wird eine neuere Softwareversion benötigt!", lstMeldungen(0))
             Assert.Equal(0, aktFrmHaupt.cmbIDProduktgruppe.Items.Count)
             MenueGesperrt(aktFrmHaupt)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ZweiteInstanz_Abgelehnt()
+        RegistryLeeren()
+        ' A second process named as this one's main module (MehrfachStart counts those), for 30 s at most.
+        Dim strName As String = Path.GetFileNameWithoutExtension(Process.GetCurrentProcess.MainModule.ModuleName)
+        Dim strKopie As String = Path.Combine(Path.GetTempPath(), "quabenor-" & Guid.NewGuid.ToString("N"), strName)
+        Directory.CreateDirectory(Path.GetDirectoryName(strKopie))
+        File.Copy("/bin/sleep", strKopie)
+        Using aktProzess As Process = Process.Start(New ProcessStartInfo(strKopie, "30") With {.UseShellExecute = False})
+            Try
+                Using aktFrmHaupt As New frmHaupt
+                    dblSoftwareVersion = 1.0
+                    aktFrmHaupt.Show()
+                    Using aktDialoge As New Dialoge(DialogResult.OK)
+                        Rufe(aktFrmHaupt, "frmHaupt_Activated", aktFrmHaupt, EventArgs.Empty)
+                        Assert.Equal({"Es wird bereits eine Instanz dieses Programmes ausgeführt!"}, aktDialoge.Meldungen)
+                    End Using
+                    Assert.True(aktFrmHaupt.IsDisposed)
+                End Using
+            Finally
+                aktProzess.Kill()
+            End Try
         End Using
     End Sub
 

@@ -53,6 +53,17 @@ Module TestUmgebung
         Return File.ReadAllLines(strLog)
     End Function
 
+    ''' <summary>
+    ''' Waits (30 s at most) until MehrfachStart sees no second copy: the single-instance test starts a
+    ''' process with this runner's name for a moment, and a parallel run on the same machine sees it too.
+    ''' </summary>
+    Public Sub KeineZweiteInstanz()
+        Dim datBis As Date = Now.AddSeconds(30)
+        While MehrfachStart() AndAlso Now < datBis
+            Threading.Thread.Sleep(200)
+        End While
+    End Sub
+
     ''' <summary>Runs a private or protected member of a form as its event would.</summary>
     Public Function Rufe(ByVal objZiel As Object, ByVal strName As String, ParamArray args() As Object) As Object
         Return objZiel.GetType.GetMethod(strName, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(objZiel, args)
