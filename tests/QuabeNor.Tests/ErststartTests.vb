@@ -90,9 +90,19 @@ Public Class ErststartTests
     Public Sub GespeicherterPfadNichtErreichbar_FragtNachAnderem()
         RegistryLeeren()
         PfadSpeichern(Path.Combine(Path.GetTempPath(), "quabenor-fehlt-" & Guid.NewGuid.ToString("N")))
+        ' "Ja" opens frmDBEingabe, whose "Beenden" (nothing changed) ends the program.
+        Dim bolEingabe As Boolean = False
+        Dim beenden As Action(Of Form) = Sub(aktForm) aktForm.BeginInvoke(New MethodInvoker(
+            Sub()
+                bolEingabe = TypeOf aktForm Is frmDBEingabe
+                Rufe(aktForm, "frmDBEingabe_Activated", aktForm, EventArgs.Empty)
+                Rufe(aktForm, "butBeenden_Click", aktForm, EventArgs.Empty)
+            End Sub))
         Using aktFrmHaupt As New frmHaupt
-            Dim lstMeldungen = Starte(aktFrmHaupt, DialogResult.No)
-            Assert.Equal({"Der aktuelle Datenpfad ist nicht erreichbar, wollen Sie einen anderen auswählen/erstellen?"}, lstMeldungen)
+            Dim lstMeldungen = Starte(aktFrmHaupt, DialogResult.Yes, beenden)
+            Assert.Equal("Der aktuelle Datenpfad ist nicht erreichbar, wollen Sie einen anderen auswählen/erstellen?", lstMeldungen(0))
+            Assert.Equal(2, lstMeldungen.Count)
+            Assert.True(bolEingabe)
             Assert.True(aktFrmHaupt.IsDisposed)
         End Using
     End Sub
