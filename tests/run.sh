@@ -11,7 +11,7 @@ export MONO_IOMAP=all
 export MONO_REGISTRY_PATH=$(mktemp -d)
 out=$(mktemp)
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-xvfb-run -a mono "$runner" "$bin/QuabeNor.Tests.dll" -noshadow -parallel none | tee "$out"
+xvfb-run -a mono "$runner" "$bin/QuabeNor.Tests.dll" -noshadow -noappdomain -parallel none | tee "$out"
 rc=${PIPESTATUS[0]}
 total=$(grep -oE "Total: [0-9]+" "$out" | tail -1 | grep -oE "[0-9]+")
 failed=$(grep -oE "Failed: [0-9]+" "$out" | tail -1 | grep -oE "[0-9]+")

@@ -17,7 +17,6 @@ Public Class SucheTests
             End Using
             Assert.Equal({"Die Suche brachte kein Ergebnis!", "Die Suchanfrage ergab zu viele Ergebnisse, bitte erweitern Sie die Suchabfrage!"}, lstMeldungen)
             Dim lstTreffer = aktFrmHaupt.tvVolltext.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToList
-            Console.WriteLine(String.Join(" / ", lstTreffer))
             Assert.Equal(3, lstTreffer.Count)
 
             aktFrmHaupt.tvVolltext.SelectedNode = aktFrmHaupt.tvVolltext.Nodes.Cast(Of TreeNode).First(Function(n) n.Text.StartsWith("1.1.1.1"))
@@ -25,7 +24,6 @@ Public Class SucheTests
             Dim aktPDF As frmPDF = aktFrmHaupt.MdiChildren.OfType(Of frmPDF).Single
             Assert.Equal("Frostschutz", aktPDF.txtSuchen.Text)
             Dim lstSeiten = aktPDF.tvVolltext.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToList
-            Console.WriteLine(String.Join(" / ", lstSeiten))
             Assert.NotEmpty(lstSeiten)
         End Using
     End Sub

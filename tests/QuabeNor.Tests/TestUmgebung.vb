@@ -6,7 +6,9 @@ Imports Microsoft.Win32
 ' program's registry key cleared, and the program's modal dialogs answered while a job runs.
 Module TestUmgebung
 
-    Public ReadOnly DatenOut As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "002_QuabeNor", "data", "out"))
+    ' The repository root, seen from the test assembly (tests/QuabeNor.Tests/bin/Debug/net48).
+    Public ReadOnly Wurzel As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(Dialoge).Assembly.Location), "..", "..", "..", "..", ".."))
+    Public ReadOnly DatenOut As String = Path.Combine(Wurzel, "002_QuabeNor", "data", "out")
 
     ''' <summary>Copies out/<name> (sample, server, CD) into a new folder and returns its path.</summary>
     Public Function KopieDaten(Optional ByVal strName As String = "sample") As String

@@ -42,7 +42,7 @@ Public Class DienstStandIn
         objListener.Start()
         Dim intPort As Integer = CType(objListener.LocalEndpoint, IPEndPoint).Port
         objListener.Stop()
-        Dim strExe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "RENBEDORService", "bin", "Debug", "net48", "RENBEDORService.exe"))
+        Dim strExe As String = Path.GetFullPath(Path.Combine(Wurzel, "stubs", "RENBEDORService", "bin", "Debug", "net48", "RENBEDORService.exe"))
         aktProzess = Process.Start(New ProcessStartInfo("mono", """" & strExe & """ """ & strDatenordner & """ " & intPort) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         ' Its first line comes once it listens.
         aktProzess.StandardOutput.ReadLine()
