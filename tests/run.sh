@@ -11,12 +11,12 @@ export MONO_IOMAP=all
 export MONO_REGISTRY_PATH=$(mktemp -d)
 out=$(mktemp)
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-xvfb-run -a mono "$runner" "$bin/QuabeNor.Tests.dll" -noshadow -noappdomain -parallel none | tee "$out"
-rc=${PIPESTATUS[0]}
+# The result is read from the runner's summary: at exit Mono may still run finalizers of forms after it.
+timeout 1800 xvfb-run -a mono "$runner" "$bin/QuabeNor.Tests.dll" -noshadow -noappdomain -parallel none | tee "$out"
 total=$(grep -oE "Total: [0-9]+" "$out" | tail -1 | grep -oE "[0-9]+")
 failed=$(grep -oE "Failed: [0-9]+" "$out" | tail -1 | grep -oE "[0-9]+")
 errors=$(grep -oE "Errors: [0-9]+" "$out" | tail -1 | grep -oE "[0-9]+")
 skipped=$(grep -oE "Skipped: [0-9]+" "$out" | tail -1 | grep -oE "[0-9]+")
 total=${total:-0}; failed=$(( ${failed:-0} + ${errors:-0} )); skipped=${skipped:-0}
 echo "$(( total - failed - skipped )) passed, $failed failed"
-[ "$rc" -eq 0 ] && [ "$total" -gt 0 ]
+[ "$failed" -eq 0 ] && [ "$total" -gt 0 ] && grep -q "TEST EXECUTION SUMMARY" "$out"

@@ -26,6 +26,8 @@ Module modInstanz
         AppName = IO.Path.GetFileNameWithoutExtension(ModuleName)
         Try
             aktPorcs = Process.GetProcessesByName(AppName) ' returns a list of running processes of this applicaion
+            ' Under Mono every other copy is named after the runtime: it is found by the program's file among its modules.
+            If aktPorcs.Length = 1 Then aktPorcs = Array.FindAll(Process.GetProcesses, Function(aktProc) HatModul(aktProc, ModuleName))
 
 
             ' The current process is in the list itself, so a second copy means more than one.
@@ -37,4 +39,12 @@ Module modInstanz
             MehrfachStart = False
         End Try
     End Function
+    Private Function HatModul(ByVal aktProc As Process, ByVal ModuleName As String) As Boolean
+        Try
+            Return aktProc.Modules.Cast(Of ProcessModule).Any(Function(aktModul) aktModul.ModuleName = ModuleName)
+        Catch
+            Return False
+        End Try
+    End Function
+
 End Module

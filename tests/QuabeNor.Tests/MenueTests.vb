@@ -47,7 +47,7 @@ Public Class MenueTests
 
         Klick(aktFrmHaupt, "mnuDateiBeenden")
         Assert.True(aktFrmHaupt.IsDisposed)
-        Assert.NotNull(Registry.LocalMachine.OpenSubKey("SOFTWARE\QuabeNor").GetValue("Start"))
+        Assert.NotNull(Registry.LocalMachine.OpenSubKey("SOFTWARE\\QuabeNor").GetValue("Start"))
     End Sub
 
     <Fact>

@@ -47,7 +47,7 @@ Public Class DienstStandIn
         ' Its first line comes once it listens.
         aktProzess.StandardOutput.ReadLine()
         strProxyServer = "http://127.0.0.1:" & intPort
-        Using aktKey As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\QuabeNor")
+        Using aktKey As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\\QuabeNor")
             aktKey.SetValue("ProxyServer", strProxyServer)
         End Using
     End Sub
