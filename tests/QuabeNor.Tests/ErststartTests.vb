@@ -6,17 +6,6 @@ Imports System.Reflection
 ' data load with the licence check refusing the sample licences, the version check, a second copy.
 Public Class ErststartTests
 
-    ''' <summary>Runs the start-up of frmHaupt (its first Activated) and answers its dialogs.</summary>
-    Private Function Starte(ByVal aktFrmHaupt As frmHaupt, ParamArray antworten() As Object) As List(Of String)
-        dblSoftwareVersion = 1.0
-        KeineZweiteInstanz()
-        aktFrmHaupt.Show()
-        Using aktDialoge As New Dialoge(antworten)
-            Rufe(aktFrmHaupt, "frmHaupt_Activated", aktFrmHaupt, EventArgs.Empty)
-            Return aktDialoge.Meldungen
-        End Using
-    End Function
-
     ''' <summary>The stored data path as the path dialog writes it for a local folder.</summary>
     Private Sub PfadSpeichern(ByVal strPfad As String)
         Dim strMeldung As String = ""
@@ -50,7 +39,7 @@ Public Class ErststartTests
                                             aktForm.DialogResult = DialogResult.OK
                                         End Sub
         Using aktFrmHaupt As New frmHaupt
-            Dim lstMeldungen = Starte(aktFrmHaupt, DialogResult.OK, eingabe, ordner, DialogResult.OK, DialogResult.No)
+            Dim lstMeldungen = StarteHauptfenster(aktFrmHaupt, DialogResult.OK, eingabe, ordner, DialogResult.OK, DialogResult.No)
             Assert.Equal("Bitte legen Sie den Pfad für die RENBEDOR-Daten fest.", lstMeldungen(0))
             Assert.Equal("Bitte schalten Sie die Lizenz frei!", lstMeldungen(3))
             Assert.StartsWith("Sie haben Änderungen", lstMeldungen(4))
@@ -74,7 +63,7 @@ Public Class ErststartTests
                                                aktForm.DialogResult = DialogResult.OK
                                            End Sub
         Using aktFrmHaupt As New frmHaupt
-            Dim lstMeldungen = Starte(aktFrmHaupt, ablehnung)
+            Dim lstMeldungen = StarteHauptfenster(aktFrmHaupt, ablehnung)
             Assert.Equal(1, lstMeldungen.Count)
             Assert.StartsWith("Es ist ein Fehler mit der aktuellen Lizenz aufgetreten:", lstMeldungen(0))
             Assert.Equal("Lizenzen werden überprüft", strSplash)
@@ -99,7 +88,7 @@ Public Class ErststartTests
                 Rufe(aktForm, "butBeenden_Click", aktForm, EventArgs.Empty)
             End Sub))
         Using aktFrmHaupt As New frmHaupt
-            Dim lstMeldungen = Starte(aktFrmHaupt, DialogResult.Yes, beenden)
+            Dim lstMeldungen = StarteHauptfenster(aktFrmHaupt, DialogResult.Yes, beenden)
             Assert.Equal("Der aktuelle Datenpfad ist nicht erreichbar, wollen Sie einen anderen auswählen/erstellen?", lstMeldungen(0))
             Assert.Equal(2, lstMeldungen.Count)
             Assert.True(bolEingabe)
@@ -119,7 +108,7 @@ Public Class ErststartTests
         conn.Close()
         PfadSpeichern(strPfad)
         Using aktFrmHaupt As New frmHaupt
-            Dim lstMeldungen = Starte(aktFrmHaupt, DialogResult.OK)
+            Dim lstMeldungen = StarteHauptfenster(aktFrmHaupt, DialogResult.OK)
             Assert.Equal(1, lstMeldungen.Count)
             Assert.StartsWith("Es wird eine neuere Softwareversion benötigt!", lstMeldungen(0))
             Assert.Equal(0, aktFrmHaupt.cmbIDProduktgruppe.Items.Count)

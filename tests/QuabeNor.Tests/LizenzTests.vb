@@ -7,24 +7,6 @@ Public Class LizenzTests
 
     Private Const strAblehnung As String = "Die Lizenz wurde nicht von diesem Lizenzserver ausgegeben und wird daher abgelehnt."
 
-    ''' <summary>
-    ''' Starts the licence server stand-in on a free port and points the program's proxy setting at
-    ''' it, as the proxy dialog and the start (GetProxydaten) do.
-    ''' </summary>
-    Private Shared Function StarteLizenzserver() As Process
-        Dim objListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        objListener.Start()
-        Dim intPort As Integer = CType(objListener.LocalEndpoint, Net.IPEndPoint).Port
-        objListener.Stop()
-        Dim strExe As String = Path.GetFullPath(Path.Combine(DatenOut, "..", "..", "..", "stubs", "RENBEDORService", "bin", "Debug", "net48", "RENBEDORService.exe"))
-        Dim objServer As Process = Process.Start(New ProcessStartInfo("mono", """" & strExe & """ """ & KopieDaten() & """ " & intPort) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        objServer.StandardOutput.ReadLine()
-        ' The key spelled as the program spells it (Mono keeps a key's values per spelling).
-        Registry.LocalMachine.CreateSubKey("SOFTWARE\\QuabeNor").SetValue("ProxyServer", "http://127.0.0.1:" & intPort)
-        GetProxydaten()
-        Return objServer
-    End Function
-
     ''' <summary>The sample data as the stored local path, with its licences (not yet purged).</summary>
     Private Shared Function LokalerPfadMitLizenzen() As String
         Dim strPfad As String = KopieDaten()
@@ -38,13 +20,13 @@ Public Class LizenzTests
         LokalerPfadMitLizenzen()
         ' No licence loaded yet (the sample licence was refused at start), so re-activation asks the server.
         datPUBLizenzStichtag = Nothing
-        Dim objServer As Process = StarteLizenzserver()
+        Dim aktStandIn As New DienstStandIn(KopieDaten())
+        GetProxydaten()
         Using aktForm = DatenpfadTests.OeffneDBEingabe(), aktDialoge As New Dialoge
             Try
                 aktForm.butAutomatischeAktivierung.PerformClick()
             Finally
-                objServer.Kill()
-                objServer.WaitForExit()
+                aktStandIn.Dispose()
             End Try
             Assert.Equal(strAblehnung, aktDialoge.Meldungen(0))
             Assert.StartsWith("Ungültiger Lizenzschlüssel!", aktDialoge.Meldungen(1))
@@ -152,14 +134,15 @@ Public Class LizenzTests
                 f.butAutomatischeAktivierung.PerformClick()
                 f.butBeenden.PerformClick()
             End Sub
-        Dim objServer As Process = StarteLizenzserver()
+        Dim aktStandIn As New DienstStandIn(KopieDaten())
+        GetProxydaten()
         Using aktFrmHaupt As New frmHaupt,
               aktDialoge As New Dialoge(Spaeter(aktLokal), Spaeter(aktReAktivieren), DialogResult.OK, DialogResult.OK, Spaeter(aktNeu), DialogResult.OK)
             strSYSDBPfad = strPfad
             Try
                 Rufe(aktFrmHaupt, "openLizenzHinzu")
             Finally
-                objServer.Kill()
+                aktStandIn.Dispose()
             End Try
             Assert.Equal(2, intLizenzen)
             Assert.Equal("INVALID-SAMPLE-KEY-1", strLizenzkey)

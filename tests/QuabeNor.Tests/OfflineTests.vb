@@ -16,17 +16,6 @@ Public Class OfflineTests
         Return datKontakt.ToString("MMyyyydd", New DateTimeFormatInfo())
     End Function
 
-    ''' <summary>Runs the start-up of frmHaupt (its first Activated) and answers its dialogs.</summary>
-    Private Function Starte(ByVal aktFrmHaupt As frmHaupt, ParamArray antworten() As Object) As List(Of String)
-        dblSoftwareVersion = 1.0
-        KeineZweiteInstanz()
-        aktFrmHaupt.Show()
-        Using aktDialoge As New Dialoge(antworten)
-            Rufe(aktFrmHaupt, "frmHaupt_Activated", aktFrmHaupt, EventArgs.Empty)
-            Return aktDialoge.Meldungen
-        End Using
-    End Function
-
     Private ReadOnly strServerFehlt As String = Path.Combine(Path.GetTempPath(), "quabenor-server-" & Guid.NewGuid.ToString("N"))
 
     <Fact>
@@ -35,7 +24,7 @@ Public Class OfflineTests
         Dim strOffline = KopieDaten()
         PfadeSpeichern(strServerFehlt, strServerFehlt, strOffline, Now.AddDays(-30))
         Using aktFrmHaupt As New frmHaupt
-            Dim lstMeldungen = Starte(aktFrmHaupt, DialogResult.Yes, DialogResult.OK, DialogResult.OK)
+            Dim lstMeldungen = StarteHauptfenster(aktFrmHaupt, DialogResult.Yes, DialogResult.OK, DialogResult.OK)
             Assert.StartsWith("Der aktuelle Server-Datenpfad ist nicht erreichbar!", lstMeldungen(0))
             Assert.StartsWith("Der RENBEDOR-Reader kann nur mehr bis zum " & Now.AddDays(-30).Date.AddMonths(3), lstMeldungen(1))
             Assert.StartsWith("Es ist ein Fehler mit der aktuellen Lizenz aufgetreten:", lstMeldungen(2))
@@ -49,7 +38,7 @@ Public Class OfflineTests
         RegistryLeeren()
         PfadeSpeichern(strServerFehlt, strServerFehlt, KopieDaten(), Now.AddMonths(-3).AddDays(-1))
         Using aktFrmHaupt As New frmHaupt
-            Dim lstMeldungen = Starte(aktFrmHaupt, DialogResult.Yes, DialogResult.OK)
+            Dim lstMeldungen = StarteHauptfenster(aktFrmHaupt, DialogResult.Yes, DialogResult.OK)
             Assert.Equal(2, lstMeldungen.Count)
             Assert.StartsWith("Der RENBEDOR Reader kann offline nicht mehr betrieben werden", lstMeldungen(1))
             Assert.True(aktFrmHaupt.IsDisposed)
@@ -63,7 +52,7 @@ Public Class OfflineTests
         Dim strOffline = KopieDaten()
         PfadeSpeichern(strOffline, strServer, strOffline, Now.AddDays(-40))
         Using aktFrmHaupt As New frmHaupt
-            Dim lstMeldungen = Starte(aktFrmHaupt, DialogResult.OK)
+            Dim lstMeldungen = StarteHauptfenster(aktFrmHaupt, DialogResult.OK)
             Assert.Equal(1, lstMeldungen.Count)
             Assert.StartsWith("Es ist ein Fehler mit der aktuellen Lizenz aufgetreten:", lstMeldungen(0))
             Assert.Equal(Kontakt(Now), RegDatenlesen().strServerDBLast)

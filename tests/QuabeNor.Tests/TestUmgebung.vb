@@ -27,6 +27,17 @@ Module TestUmgebung
         Next
     End Sub
 
+    ''' <summary>Runs the start-up of frmHaupt (its first Activated) and answers its dialogs.</summary>
+    Public Function StarteHauptfenster(ByVal aktFrmHaupt As frmHaupt, ParamArray antworten() As Object) As List(Of String)
+        dblSoftwareVersion = 1.0
+        KeineZweiteInstanz()
+        aktFrmHaupt.Show()
+        Using aktDialoge As New Dialoge(antworten)
+            Rufe(aktFrmHaupt, "frmHaupt_Activated", aktFrmHaupt, EventArgs.Empty)
+            Return aktDialoge.Meldungen
+        End Using
+    End Function
+
     Public Sub RegistryLeeren()
         ' Spelled as the program spells it: Mono keeps a key's values per spelling, and another
         ' spelling would leave the program's view of the key as it was.
