@@ -356,7 +356,7 @@ Public Class frmLokalCDUpdate
         SaveFileDialog.Filter = "LOG Dateien (*.log)|*.log"
         SaveFileDialog.FileName = ""
         SaveFileDialog.FilterIndex = 1
-        SaveFileDialog.InitialDirectory = "C:\"
+        SaveFileDialog.InitialDirectory = Path.GetPathRoot(Application.StartupPath)
         SaveFileDialog.RestoreDirectory = True
 
         'Log schreiben

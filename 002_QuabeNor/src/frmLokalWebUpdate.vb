@@ -261,7 +261,7 @@ Partial Public Class frmLokalWebUpdate
             .Filter = "LOG Dateien (*.log)|*.log"
             .FileName = ""
             .FilterIndex = 1
-            .InitialDirectory = "C:\"
+            .InitialDirectory = Path.GetPathRoot(Application.StartupPath)
             .RestoreDirectory = True
         End With
 

@@ -211,10 +211,10 @@ Public Class UpdateTests
 
     ''' <summary>An answer to a file dialog: the file name typed in, then Open or Save.</summary>
     Private Shared Function Datei(ByVal strDatei As String) As Action(Of Form)
-        Return Sub(f)
-                   AlleControls(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = strDatei
-                   CType(f.AcceptButton, Button).PerformClick()
-               End Sub
+        Return Klicke(Sub(f)
+                          AlleControls(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = strDatei
+                          CType(f.AcceptButton, Button).PerformClick()
+                      End Sub)
     End Function
 
     Private Shared Function AlleControls(ByVal aktControl As Control) As IEnumerable(Of Control)
