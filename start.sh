@@ -2,7 +2,8 @@
 # Starts QuabeNor under Mono with its stand-ins: builds what is missing (program, sample data), starts the
 # licence/update web service stand-in on 127.0.0.1, prepares a registry folder of its own (kept in
 # ~/.quabenor/registry) whose proxy setting points at the stand-in and whose file association runs the
-# viewer stand-in, puts the browser stand-in first on PATH, and runs the program (on Xvfb if no display).
+# viewer stand-in, puts the browser stand-in first on PATH, starts the PDF printer (prints land in ~/PDF),
+# and runs the program (on Xvfb if no display).
 set -u
 root=$(cd "$(dirname "$0")" && pwd)
 port=${QUABENOR_PORT:-8731}
@@ -15,6 +16,7 @@ export MONO_IOMAP=all
 export MONO_REGISTRY_PATH=${MONO_REGISTRY_PATH:-$HOME/.quabenor/registry}
 mkdir -p "$MONO_REGISTRY_PATH"
 sh "$root/stubs/Registry/setup.sh" "$MONO_REGISTRY_PATH" "$port" || exit 1
+sh "$root/stubs/Printer/setup.sh" || echo "No PDF printer: printing will find none." >&2
 export PATH="$root/stubs/Browser/xdg:$PATH"
 export STUB_BROWSER_LOG=${STUB_BROWSER_LOG:-$HOME/.quabenor/browser.log}
 export STUB_VIEWER_LOG=${STUB_VIEWER_LOG:-$HOME/.quabenor/viewer.log}

@@ -441,10 +441,11 @@ Public Class AxVSPDFViewer
                 Dim intBis As Integer = If(dokument.PrinterSettings.PrintRange = PrintRange.SomePages, Math.Min(dokument.PrinterSettings.ToPage, pageCount), pageCount)
                 AddHandler dokument.PrintPage, Sub(s As Object, e As PrintPageEventArgs)
                                                    Dim objSeite = pdfDokument.GetPage(intNr)
-                                                   ' print units are 1/100 inch
-                                                   Dim dblFaktor As Double = 100.0 / 72.0
-                                                   If bolEinpassen Then dblFaktor = Math.Min(e.MarginBounds.Width / objSeite.Width, e.MarginBounds.Height / objSeite.Height)
-                                                   SeiteZeichnen(e.Graphics, intNr, dblFaktor, e.MarginBounds.Left, e.MarginBounds.Top)
+                                                   ' drawn in the printer's points (its margins are in 1/100 inch), where Mono places text and sizes pixel fonts whatever the page unit
+                                                   e.Graphics.PageUnit = GraphicsUnit.Point
+                                                   Dim dblFaktor As Double = 1
+                                                   If bolEinpassen Then dblFaktor = Math.Min(e.MarginBounds.Width * 0.72 / objSeite.Width, e.MarginBounds.Height * 0.72 / objSeite.Height)
+                                                   SeiteZeichnen(e.Graphics, intNr, dblFaktor, e.MarginBounds.Left * 0.72F, e.MarginBounds.Top * 0.72F)
                                                    intNr += 1
                                                    e.HasMorePages = intNr <= intBis
                                                End Sub

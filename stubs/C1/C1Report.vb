@@ -124,7 +124,7 @@ Namespace C1.Win.C1Report
             Using g As Graphics = Graphics.FromImage(bild)
                 g.Clear(Color.White)
                 g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
-                If page >= 0 AndAlso page < mSeiten.Count Then SeiteZeichnen(g, mSeiten(page))
+                If page >= 0 AndAlso page < mSeiten.Count Then SeiteZeichnen(g, mSeiten(page), GraphicsUnit.Pixel)
             End Using
             Return bild
         End Function
@@ -444,16 +444,17 @@ Namespace C1.Win.C1Report
         End Sub
 
         Private Sub mDocument_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles mDocument.PrintPage
-            If mDruckSeite < mSeiten.Count Then SeiteZeichnen(e.Graphics, mSeiten(mDruckSeite))
+            If mDruckSeite < mSeiten.Count Then SeiteZeichnen(e.Graphics, mSeiten(mDruckSeite), GraphicsUnit.Point)
             mDruckSeite += 1
             e.HasMorePages = mDruckSeite < mSeiten.Count
         End Sub
 
-        ' Draws one page in the device's pixels (a twip is 1/1440 inch).
-        Private Shared Sub SeiteZeichnen(ByVal g As Graphics, ByVal seite As List(Of Element))
-            g.PageUnit = GraphicsUnit.Pixel
-            Dim fx As Double = g.DpiX / 1440
-            Dim fy As Double = g.DpiY / 1440
+        ' Draws one page in the device's units, pixels of a picture or a printer's points (a twip is
+        ' 1/1440 inch): Mono places text and sizes pixel fonts in the device's units whatever the page unit.
+        Private Shared Sub SeiteZeichnen(ByVal g As Graphics, ByVal seite As List(Of Element), ByVal einheit As GraphicsUnit)
+            g.PageUnit = einheit
+            Dim fx As Double = If(einheit = GraphicsUnit.Point, 1 / 20, g.DpiX / 1440)
+            Dim fy As Double = If(einheit = GraphicsUnit.Point, 1 / 20, g.DpiY / 1440)
             For Each el As Element In seite
                 Dim rahmen As New RectangleF(CSng(el.X * fx), CSng(el.Y * fy), CSng(el.B * fx), CSng(el.H * fy))
                 If el.Hinter <> Color.Empty Then
@@ -499,7 +500,10 @@ Namespace C1.Win.C1Report
             Using format As New StringFormat(StringFormatFlags.NoClip), pinsel As New SolidBrush(el.Vorder)
                 format.Alignment = CType(waagrecht, StringAlignment)
                 For Each z As Zeile In el.Zeilen
-                    g.DrawString(z.Text, z.Font, pinsel, New RectangleF(rahmen.Left, CSng(y * fy), rahmen.Width, CSng(z.Hoehe * fy)), format)
+                    ' the font sized in the device's units (fy * 20 of them to a point)
+                    Using font As New Font(z.Font.FontFamily, CSng(z.Font.SizeInPoints * fy * 20), z.Font.Style, GraphicsUnit.Pixel)
+                        g.DrawString(z.Text, font, pinsel, New RectangleF(rahmen.Left, CSng(y * fy), rahmen.Width, CSng(z.Hoehe * fy)), format)
+                    End Using
                     y += z.Hoehe
                 Next
             End Using

@@ -22,16 +22,24 @@ Public Class DruckTests
                     Dim aktTitel = aktFrmHaupt.repInh.Fields("txtUEBERGesamt")
                     lstZeilen.Add(String.Join("|", aktFrmHaupt.repInh.DataSource.GetFieldValue(4), aktFrmHaupt.repInh.DataSource.GetFieldValue(1), aktFrmHaupt.repInh.DataSource.GetFieldValue(3), aktTitel.Font.Size, aktTitel.Font.Bold, aktTitel.Font.Strikethrough))
                 End Sub
+            ' the preview, then Drucken on the printer PDF
             Dim strSeite As String = ""
-            Using New Dialoge(New Action(Of Form)(Sub(f)
-                                                     Dim frmVorschau = CType(f, frmPrint)
-                                                     If frmVorschau.picVorschau.Image IsNot Nothing Then strSeite = frmVorschau.lblSeite.Text
-                                                     f.Close()
-                                                 End Sub))
-                Rufe(aktFrmHaupt, "MainUltraToolbarsManager_ToolClick", aktFrmHaupt.MainUltraToolbarsManager, New ToolClickEventArgs(aktFrmHaupt.MainUltraToolbarsManager.Tools("mnuInhaltsverzeichnisDrucken")))
-            End Using
+            Dim objAusdruck = Ausdruck(Sub()
+                                           Using New Dialoge(Spaeter(Of frmPrint)(Sub(f)
+                                                                                     If f.picVorschau.Image IsNot Nothing Then strSeite = f.lblSeite.Text
+                                                                                     f.butDrucken.PerformClick()
+                                                                                 End Sub), New Action(Of Form)(Sub(d) CType(d.AcceptButton, Button).PerformClick()))
+                                               Rufe(aktFrmHaupt, "MainUltraToolbarsManager_ToolClick", aktFrmHaupt.MainUltraToolbarsManager, New ToolClickEventArgs(aktFrmHaupt.MainUltraToolbarsManager.Tools("mnuInhaltsverzeichnisDrucken")))
+                                           End Using
+                                       End Sub)
 
             Assert.Equal("Seite 1 von 1", strSeite)
+            ' printed as previewed: every text within the page, the title between the first two rules, a heading in its size
+            Dim objSeite = objAusdruck.GetPage(1)
+            Assert.True(AllesAufDerSeite(objSeite))
+            Dim lstRegeln = objSeite.Paths.Where(Function(p) p.IsStroked).Select(Function(p) UglyToad.PdfPig.Core.PdfSubpath.GetBoundingRectangle(p).Value.Bottom).OrderByDescending(Function(y) y).ToList
+            Assert.InRange(objSeite.GetWords.First(Function(w) w.Text = "INHALTSVERZEICHNIS").BoundingBox.Bottom, lstRegeln(1), lstRegeln(0))
+            Assert.Equal(12, objSeite.GetWords.First(Function(w) w.Text = "Allgemeines").Letters(0).PointSize, 0)
             Assert.Contains("INHALTSVERZEICHNIS", aktFrmHaupt.repInh.Fields("txrKopfzeileRTF").Text)
             Assert.Equal("Stichtag*: " & String.Format("{0:d}", #3/1/2024#), aktFrmHaupt.repInh.Fields("txtStichtag").Text)
             Assert.StartsWith("Druckdatum: " & String.Format("{0:d}", Now), aktFrmHaupt.repInh.Fields("txtDruckdatum").Text)

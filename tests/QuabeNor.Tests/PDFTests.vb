@@ -72,19 +72,27 @@ Public Class PDFTests
     End Sub
 
     <Fact>
-    Public Sub PDF_DruckenMitDemGemerktenDrucker()
+    Public Sub PDF_DruckenMitDemGemerktenDruckerWieAmSchirm()
         RegistryLeeren()
         Using aktFrmHaupt As New frmHaupt
             Dim frm As frmPDF = OeffneLinkdokument(aktFrmHaupt, KopieDaten(), 1)
-            aktDrucker = "Drucker vom letzten Druck"
-            Using aktDialoge As New Dialoge(DialogResult.Cancel)
-                Rufe(frm, "RTFUltraToolbarsManager_ToolClick", frm.RTFUltraToolbarsManager, New ToolClickEventArgs(frm.RTFUltraToolbarsManager.Tools("mnuBearbeitenDrucken")))
-                ' the print dialog only (no "Es wird bereits gedruckt!")
-                Assert.Equal(1, aktDialoge.Meldungen.Count)
-            End Using
-            Assert.Equal("Drucker vom letzten Druck", frm.PDFViewer.printer.printerName)
-            Assert.Equal("Drucker vom letzten Druck", aktDrucker)
+            aktDrucker = "PDF"
+            Dim objAusdruck = Ausdruck(Sub()
+                                           Using aktDialoge As New Dialoge(New Action(Of Form)(Sub(f) CType(f.AcceptButton, Button).PerformClick()))
+                                               Rufe(frm, "RTFUltraToolbarsManager_ToolClick", frm.RTFUltraToolbarsManager, New ToolClickEventArgs(frm.RTFUltraToolbarsManager.Tools("mnuBearbeitenDrucken")))
+                                               ' the print dialog only (no "Es wird bereits gedruckt!")
+                                               Assert.Equal(1, aktDialoge.Meldungen.Count)
+                                           End Using
+                                       End Sub)
+            Assert.Equal("PDF", frm.PDFViewer.printer.printerName)
             Assert.False(bolAktDruck)
+            ' printed as shown: the words within the page, each link frame around its line
+            Assert.Equal(3, objAusdruck.NumberOfPages)
+            Dim objSeite = objAusdruck.GetPage(1)
+            Assert.True(AllesAufDerSeite(objSeite))
+            Dim lstRahmen = objSeite.Paths.Where(Function(p) p.IsStroked).Select(Function(p) UglyToad.PdfPig.Core.PdfSubpath.GetBoundingRectangle(p).Value).ToList
+            Assert.Equal(3, lstRahmen.Count)
+            Assert.All(lstRahmen, Sub(r) Assert.Contains(objSeite.Letters, Function(l) l.GlyphRectangle.Left > r.Left AndAlso l.GlyphRectangle.Right < r.Right AndAlso l.GlyphRectangle.Bottom > r.Bottom AndAlso l.GlyphRectangle.Top < r.Top))
         End Using
         aktDrucker = ""
     End Sub

@@ -69,6 +69,34 @@ Module TestUmgebung
     End Function
 
     ''' <summary>
+    ''' Runs aktDruck and returns the printout that the PDF printer (stubs/Printer) writes into ~/PDF as
+    ''' a new file (30 s at most).
+    ''' </summary>
+    Public Function Ausdruck(ByVal aktDruck As Action) As UglyToad.PdfPig.PdfDocument
+        Dim strOrdner As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Directory.CreateDirectory(strOrdner)
+        Dim strVorher As String() = Directory.GetFiles(strOrdner)
+        aktDruck()
+        Dim datBis As Date = Now.AddSeconds(30)
+        Do
+            For Each strDatei In Directory.GetFiles(strOrdner, "*.pdf").Except(strVorher)
+                Try
+                    Return UglyToad.PdfPig.PdfDocument.Open(strDatei)
+                Catch ex As Exception
+                    ' still being written
+                End Try
+            Next
+            Threading.Thread.Sleep(200)
+        Loop While Now < datBis
+        Throw New TimeoutException("Kein Ausdruck in " & strOrdner)
+    End Function
+
+    ''' <summary>Whether every letter of a printed page stands within the page.</summary>
+    Public Function AllesAufDerSeite(ByVal objSeite As UglyToad.PdfPig.Content.Page) As Boolean
+        Return objSeite.Letters.All(Function(l) l.GlyphRectangle.Left >= 0 AndAlso l.GlyphRectangle.Right <= objSeite.Width AndAlso l.GlyphRectangle.Bottom >= 0 AndAlso l.GlyphRectangle.Top <= objSeite.Height)
+    End Function
+
+    ''' <summary>
     ''' Waits (30 s at most) until MehrfachStart sees no second copy: the single-instance test starts a
     ''' process with this runner's name for a moment, and a parallel run on the same machine sees it too.
     ''' </summary>
