@@ -142,7 +142,8 @@ Public Class frmPDF
 
 	End Sub
 
-	Private Sub frmPDF_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+	' Shown as well: Mono raises the Activated of an MDI child that opens maximized before its Load.
+	Private Sub frmPDF_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
 		If bolFirstStart Then
 			Try
 				Me.tvOutlines.ExpandAll()

@@ -35,6 +35,8 @@ Public Class PDFTests
             Assert.Equal("125 %", frm.txtZoomProzent.Text)
 
             Dim aktLesezeichen As TreeNode = frm.tvOutlines.Nodes(0)
+            ' the tree opens with the document's bookmarks shown (frmPDF's first activation)
+            Assert.True(aktLesezeichen.IsExpanded AndAlso aktLesezeichen.Nodes(1).IsExpanded)
             Assert.Equal({"Richtlinie Produktgruppenzuteilung", "2 Zuteilung", "Anhang", "0101_Zeichnung.cdr"}, Texte(aktLesezeichen.Nodes))
             frm.tvOutlines.SelectedNode = aktLesezeichen.Nodes(1).Nodes(0)
             Assert.Equal("2.1 Frostschutzschichten", frm.tvOutlines.SelectedNode.Text)
