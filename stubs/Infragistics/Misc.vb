@@ -56,6 +56,7 @@ Namespace Infragistics.Win.Misc
         Private Sub ApplyAppearance(sender As Object, e As EventArgs)
             If _appearance Is Nothing Then Return
             Dim img As Image = _appearance.Picture
+            If IsBlank(img) Then img = Nothing ' a blank placeholder takes no room from the caption
             If img IsNot Nothing AndAlso Not _imageSize.IsEmpty AndAlso img.Size <> _imageSize Then img = New Bitmap(img, _imageSize)
             Image = img
             ImageAlign = Global.Infragistics.Win.Appearance.ToContentAlignment(_appearance.ImageHAlign, _appearance.ImageVAlign)
@@ -64,6 +65,12 @@ Namespace Infragistics.Win.Misc
             If Not _appearance.ForeColor.IsEmpty Then ForeColor = _appearance.ForeColor
             If Not _appearance.BackColor.IsEmpty Then BackColor = _appearance.BackColor
         End Sub
+
+        ''' <summary>True for a bitmap with no visible pixel (the placeholders of the program's images).</summary>
+        Private Shared Function IsBlank(img As Image) As Boolean
+            Dim bmp As Bitmap = TryCast(img, Bitmap)
+            Return bmp IsNot Nothing AndAlso Enumerable.Range(0, bmp.Width * bmp.Height).All(Function(i) bmp.GetPixel(i Mod bmp.Width, i \ bmp.Width).A = 0)
+        End Function
     End Class
 
 End Namespace
