@@ -1,6 +1,7 @@
 ' Stand-in for Infragistics.Win.Misc.UltraButton: a Windows Forms button that shows the image and
 ' alignment of its Appearance.
 Imports System.Drawing
+Imports System.Reflection
 Imports System.Windows.Forms
 
 Namespace Infragistics.Win.Misc
@@ -11,6 +12,13 @@ Namespace Infragistics.Win.Misc
         Private _appearance As Appearance
         Private _imageSize As Size = Size.Empty
         Private _showFocusRect As Boolean = True
+
+        ' Mono draws a Button's caption 4 pixels inside each edge, clipped there and, by its TextBoxControl
+        ' flag, only in whole lines: a button 20 pixels high shows none. The real control draws it all.
+        Public Sub New()
+            Dim field As FieldInfo = GetType(ButtonBase).GetField("text_format_flags", BindingFlags.Instance Or BindingFlags.NonPublic)
+            If field IsNot Nothing Then field.SetValue(Me, (CType(field.GetValue(Me), TextFormatFlags) And Not TextFormatFlags.TextBoxControl) Or TextFormatFlags.NoClipping)
+        End Sub
 
         Public Property ButtonStyle As UIElementButtonStyle
 
@@ -46,6 +54,14 @@ Namespace Infragistics.Win.Misc
                 Invalidate()
             End Set
         End Property
+
+        ' Mono's default font is wider than the Windows one: a caption with room for one line only that
+        ' would not fit in it gets a smaller font, so that it shows in full as on Windows.
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            Dim textWidth As Integer = TextRenderer.MeasureText(Text, Font, Size.Empty, TextFormatFlags.NoPadding).Width
+            If Height - 6 < 2 * Font.Height AndAlso textWidth > Width - 8 Then Font = New Font(Font.FontFamily, Font.Size * (Width - 10) / textWidth, Font.Style)
+            MyBase.OnPaint(e)
+        End Sub
 
         Protected Overrides ReadOnly Property ShowFocusCues As Boolean
             Get
