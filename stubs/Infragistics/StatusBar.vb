@@ -61,6 +61,14 @@ Namespace Infragistics.Win.UltraWinStatusBar
             Next
         End Sub
 
+        ' The form's scaling (Mono's AutoScale) widens the controls in the panels; their panels widen with them.
+        Protected Overrides Sub ScaleCore(dx As Single, dy As Single)
+            MyBase.ScaleCore(dx, dy)
+            For Each p As UltraStatusPanel In Panels
+                p.Width = CInt(p.Width * dx)
+            Next
+        End Sub
+
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
             For Each r As Rectangle In PanelBounds()
