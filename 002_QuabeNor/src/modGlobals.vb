@@ -101,6 +101,7 @@ Module modGlobals
         ' The form is created outside the Try, so an exception in its constructor is not caught
         ' here.
         Dim frmHaupt As New frmHaupt
+        AddHandler System.Windows.Forms.Application.ThreadException, AddressOf Programmfehler
         ' An exception from GetFormStart or from the message loop is only stored in Fehler, and
         ' Main then returns without showing anything.
         Try
@@ -110,6 +111,18 @@ Module modGlobals
             Fehler = Ex
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' Mono hands an exception of a form's Load to this event instead of letting it leave Show, as
+    ''' Windows does, and with no handler it ends the program, also for an exception in an event. The
+    ''' first goes back to the caller of Show; the others get the dialog that Windows shows.
+    ''' </summary>
+    Private Sub Programmfehler(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
+        If New StackTrace(e.Exception).GetFrames().Last.GetMethod.Name = "OnLoadInternal" Then System.Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(e.Exception).Throw()
+        Using aktDialog As New ThreadExceptionDialog(e.Exception)
+            If aktDialog.ShowDialog() = DialogResult.Abort Then System.Windows.Forms.Application.Exit()
+        End Using
     End Sub
 
 End Module

@@ -75,6 +75,39 @@ Public Class ErststartTests
         End Using
     End Sub
 
+    ' The locked menu, started by Main: the contents window finds no tables and its Load fails. As on
+    ' Windows, that comes back through Show (out of "Inhaltsverzeichnis anzeigen", into the Catch of
+    ' "Alle Fenster schließen"), and the program goes on and saves its placement when it closes.
+    <Fact>
+    Public Sub GesperrtesMenue_InhaltsverzeichnisOhneTabellen_ProgrammLaeuftWeiter()
+        RegistryLeeren()
+        PfadSpeichern(KopieDaten())
+        Dim exAnzeigen As Exception = Nothing
+        Dim bolLaeuft As Boolean
+        Using uhr As New Timer With {.Interval = 200}
+            AddHandler uhr.Tick, Sub()
+                                     Dim aktForm = Application.OpenForms.OfType(Of frmHaupt).FirstOrDefault
+                                     If aktForm Is Nothing OrElse Not aktForm.Visible OrElse Not Application.MessageLoop Then Exit Sub
+                                     uhr.Stop()
+                                     StarteHauptfenster(aktForm, DialogResult.OK)
+                                     Dim klick = Sub(strKey As String) Rufe(aktForm, "MainUltraToolbarsManager_ToolClick", aktForm.MainUltraToolbarsManager, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(aktForm.MainUltraToolbarsManager.Tools(strKey)))
+                                     Try
+                                         klick("mnuInhaltsverzeichnisAnzeigen")
+                                     Catch ex As TargetInvocationException
+                                         exAnzeigen = ex.InnerException
+                                     End Try
+                                     klick("mnuFensterAlle")
+                                     bolLaeuft = aktForm.Visible AndAlso Not aktForm.IsDisposed
+                                     aktForm.Close()
+                                 End Sub
+            uhr.Start()
+            modGlobals.Main()
+        End Using
+        Assert.IsType(Of IndexOutOfRangeException)(exAnzeigen)
+        Assert.True(bolLaeuft)
+        Assert.NotEqual("", RegDatenlesenStart())
+    End Sub
+
     <Fact>
     Public Sub GespeicherterPfadNichtErreichbar_FragtNachAnderem()
         RegistryLeeren()
