@@ -249,6 +249,7 @@ Partial Public Class frmHaupt
                     frmDBEingabe.ControlBox = False
                     frmDBEingabe.StartPosition = FormStartPosition.CenterParent
                     frmDBEingabe.ShowDialog(Me)
+                    frmDBEingabe.Dispose()
 
                     ' IDHaupt carries the dialog result. "Close" or an empty value ends the
                     ' program, and any other value is the chosen data path.
@@ -326,6 +327,7 @@ Partial Public Class frmHaupt
                             frmDBEingabe.ControlBox = False
                             frmDBEingabe.StartPosition = FormStartPosition.CenterParent
                             frmDBEingabe.ShowDialog(Me)
+                            frmDBEingabe.Dispose()
 
                             If aktGeaendert.IDHaupt = "Close" Then
                                 Me.Close()
@@ -375,6 +377,7 @@ Partial Public Class frmHaupt
                         frmDBEingabe.ControlBox = False
                         frmDBEingabe.StartPosition = FormStartPosition.CenterParent
                         frmDBEingabe.ShowDialog(Me)
+                        frmDBEingabe.Dispose()
 
                         If aktGeaendert.IDHaupt = "Close" Then
                             Me.Close()

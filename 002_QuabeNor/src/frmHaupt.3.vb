@@ -273,6 +273,7 @@ Partial Public Class frmHaupt
                     defDB.ControlBox = False
                     defDB.StartPosition = FormStartPosition.CenterParent
                     defDB.ShowDialog(Me)
+                    defDB.Dispose()
                     If aktGeaendert.IDHaupt = "Close" Then
                         Me.Close()
                         Exit Sub

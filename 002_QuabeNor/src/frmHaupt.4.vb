@@ -530,6 +530,7 @@ Partial Public Class frmHaupt
             ' The dialog is shown modally with this form as its owner, so it stays above the main
             ' window.
             .ShowDialog(Me)
+            .Dispose()
         End With
     End Function
 

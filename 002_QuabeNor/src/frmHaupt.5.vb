@@ -273,6 +273,7 @@ Partial Public Class frmHaupt
             .ControlBox = True
             .StartPosition = Windows.Forms.FormStartPosition.CenterParent
             .ShowDialog(Me)
+            .Dispose()
         End With
     End Sub
 
@@ -288,6 +289,7 @@ Partial Public Class frmHaupt
             .ControlBox = False
             .StartPosition = Windows.Forms.FormStartPosition.CenterParent
             .ShowDialog(Me)
+            .Dispose()
         End With
 
         ' An empty IDHaupt means the dialog returned no database path. The data is reloaded only
@@ -319,6 +321,7 @@ Partial Public Class frmHaupt
             .ControlBox = False
             .StartPosition = Windows.Forms.FormStartPosition.CenterParent
             .ShowDialog(Me)
+            .Dispose()
         End With
     End Sub
 
@@ -336,6 +339,7 @@ Partial Public Class frmHaupt
             .ControlBox = False
             .StartPosition = Windows.Forms.FormStartPosition.CenterParent
             .ShowDialog(Me)
+            .Dispose()
         End With
     End Sub
 
@@ -361,6 +365,7 @@ Partial Public Class frmHaupt
                 .ControlBox = False
                 .StartPosition = Windows.Forms.FormStartPosition.CenterParent
                 .ShowDialog(Me)
+                .Dispose()
             End With
         Else
             If Not Dir(aktSYSDatenpfad.strServerPfad & "\RENBEDOR.fgd") = "" Then
@@ -377,6 +382,7 @@ Partial Public Class frmHaupt
                     .ControlBox = False
                     .StartPosition = Windows.Forms.FormStartPosition.CenterParent
                     .ShowDialog(Me)
+                    .Dispose()
                 End With
             Else
                 MsgBox("Es konnte keine Verbindung zum Server aufgenommen werden!", MsgBoxStyle.Information)
@@ -443,6 +449,7 @@ Partial Public Class frmHaupt
             .ControlBox = False
             .StartPosition = Windows.Forms.FormStartPosition.CenterParent
             .ShowDialog(Me)
+            .Dispose()
         End With
     End Sub
 
@@ -458,6 +465,7 @@ Partial Public Class frmHaupt
             .ControlBox = False
             .StartPosition = Windows.Forms.FormStartPosition.CenterParent
             .ShowDialog(Me)
+            .Dispose()
         End With
         ' The dialog sets IDHaupt to "Ja" when the web update should follow.
         If aktGeaendert.IDHaupt = "Ja" Then

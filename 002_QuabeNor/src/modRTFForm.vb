@@ -18,6 +18,7 @@ Module modRTFForm
         frmRT.ControlBox = True
         frmRT.StartPosition = FormStartPosition.CenterParent
         frmRT.ShowDialog(parentForm)
+        frmRT.Dispose()
 
     End Function
 

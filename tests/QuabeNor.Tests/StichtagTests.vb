@@ -19,10 +19,13 @@ Public Class StichtagTests
         Return ""
     End Function
 
+    Private ReadOnly lstDialoge As New List(Of Form)
+
     ' Übernehmen in frmStichdatum with the given date, after the dialog has finished showing.
     Private Function Uebernehmen(ByVal datStichtag As Date) As Action(Of Form)
         Return Sub(f)
                    Dim frmDlg = CType(f, frmStichdatum)
+                   lstDialoge.Add(frmDlg)
                    frmDlg.DateTimePicker1.Value = datStichtag
                    frmDlg.BeginInvoke(New Action(AddressOf frmDlg.butUebernehmen.PerformClick))
                End Sub
@@ -44,6 +47,9 @@ Public Class StichtagTests
                 Assert.Equal("Der Stichtag darf nicht in der Zukunft liegen!", aktDialoge.Meldungen(1))
                 Assert.StartsWith("Das Inhaltsverzeichnis und der Stand der Daten", aktDialoge.Meldungen(3))
             End Using
+            ' Each dialog is disposed once closed: Mono would dispose it on the finalizer thread, where the
+            ' main window's date picker fails and ends the program.
+            Assert.All(lstDialoge, Sub(f) Assert.True(f.IsDisposed))
             Assert.Equal(#3/1/2024#, datPUBStichtag.Date)
             Assert.Equal(#9/1/2023#, datPUBLetzterStichtag)
             Assert.EndsWith("STR_1.2.1_v1.pdf", Datei121(aktFrmHaupt))
