@@ -60,7 +60,9 @@ Partial Public Class frmLokalWebUpdate
         ' Start may be called only once on this Thread object. The update button is hidden before
         ' Start, and MakeUpdate leaves it hidden on every exit, so an update runs at most once per
         ' window.
-        myThread = New Thread(AddressOf Me.MakeUpdate)
+        ' MakeUpdate writes the window's controls and shows messages, so the thread has it run on the
+        ' window's thread (Mono's Windows Forms fails on controls used from another thread).
+        myThread = New Thread(Sub() Invoke(New MethodInvoker(AddressOf Me.MakeUpdate)))
 
         ' The window always opens in the collapsed layout. butDetails_Click toggles on
         ' txtLog.Visible, so shrinking and growing always alternate.

@@ -60,6 +60,46 @@ Public Class UpdateTests
         Assert.Equal("Nein", RegDatenlesenUpdateRemember())
     End Sub
 
+    ' J19 with the service not reachable (its proxy setting points at a port that nothing answers), the
+    ' details open: the program's message, shown on the window's thread, and the window usable again.
+    <Fact>
+    Public Sub WebUpdate_DienstNichtErreichbar_MeldungUndFensterBedienbar()
+        RegistryLeeren()
+        Dim bolFensterThread, bolBedienbar As Boolean
+        Dim strLog As String = ""
+        Using aktFrmHaupt As New frmHaupt
+            aktFrmHaupt.Show()
+            LadeHinterDerPruefung(aktFrmHaupt, KopieDaten(), 1)
+            Using New DienstStandIn(KopieDaten("server"))
+            End Using
+            GetProxydaten()
+            Using aktDialoge As New Dialoge(Klicke(Sub(f)
+                                                       Dim frmWeb As frmLokalWebUpdate = CType(f, frmLokalWebUpdate)
+                                                       Rufe(f, "butDetails_Click", f, EventArgs.Empty)
+                                                       Rufe(f, "butAutomatischeAktivierung_Click", f, EventArgs.Empty)
+                                                       Dim datEnde As Date = Now.AddSeconds(60)
+                                                       Do Until frmWeb.butBeenden.Visible OrElse Now > datEnde
+                                                           Application.DoEvents()
+                                                           Thread.Sleep(20)
+                                                       Loop
+                                                       strLog = frmWeb.txtLog.Text
+                                                       bolBedienbar = frmWeb.butBeenden.Visible AndAlso frmWeb.Enabled
+                                                       Rufe(f, "butBeenden_Click", f, EventArgs.Empty)
+                                                   End Sub),
+                                            New Action(Of Form)(Sub(f)
+                                                                    bolFensterThread = Not f.InvokeRequired
+                                                                    f.DialogResult = DialogResult.OK
+                                                                End Sub))
+                Rufe(aktFrmHaupt, "openLokalWebUpdate")
+                Assert.Equal(2, aktDialoge.Meldungen.Count)
+                Assert.StartsWith("Die Verbindung mit dem RENBEDOR-Service konnte nicht hergestellt werden.", aktDialoge.Meldungen(1))
+            End Using
+        End Using
+        Assert.True(bolFensterThread)
+        Assert.True(bolBedienbar)
+        Assert.Contains("Die Verbindung mit dem RENBEDOR-Service konnte nicht hergestellt werden.", strLog)
+    End Sub
+
     ' J19 behind the licence check, for a licence whose date has passed: renewal and check are asked of
     ' the licence server (the stand-in), which refuses; the refusal stands in the log on lines of its own.
     <Fact>
