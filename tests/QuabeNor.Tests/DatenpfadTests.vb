@@ -25,7 +25,7 @@ Public Class DatenpfadTests
         End Sub
 
     Private Shared Function LeererOrdner() As String
-        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "quabenor-" & Guid.NewGuid.ToString("N"))).FullName
+        Return Directory.CreateDirectory(Path.Combine(TestOrdner, "quabenor-" & Guid.NewGuid.ToString("N"))).FullName
     End Function
 
     <Fact>

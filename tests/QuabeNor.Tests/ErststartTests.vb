@@ -111,7 +111,7 @@ Public Class ErststartTests
     <Fact>
     Public Sub GespeicherterPfadNichtErreichbar_FragtNachAnderem()
         RegistryLeeren()
-        PfadSpeichern(Path.Combine(Path.GetTempPath(), "quabenor-fehlt-" & Guid.NewGuid.ToString("N")))
+        PfadSpeichern(Path.Combine(TestOrdner, "quabenor-fehlt-" & Guid.NewGuid.ToString("N")))
         ' "Ja" opens frmDBEingabe, whose "Beenden" (nothing changed) ends the program.
         Dim bolEingabe As Boolean = False
         Dim beenden As Action(Of Form) = Sub(aktForm) aktForm.BeginInvoke(New MethodInvoker(
@@ -154,7 +154,7 @@ Public Class ErststartTests
         RegistryLeeren()
         ' A second process named as this one's main module (MehrfachStart counts those), for 30 s at most.
         Dim strName As String = Path.GetFileNameWithoutExtension(Process.GetCurrentProcess.MainModule.ModuleName)
-        Dim strKopie As String = Path.Combine(Path.GetTempPath(), "quabenor-" & Guid.NewGuid.ToString("N"), strName)
+        Dim strKopie As String = Path.Combine(TestOrdner, "quabenor-" & Guid.NewGuid.ToString("N"), strName)
         Directory.CreateDirectory(Path.GetDirectoryName(strKopie))
         File.Copy("/bin/sleep", strKopie)
         Using aktProzess As Process = Process.Start(New ProcessStartInfo(strKopie, "30") With {.UseShellExecute = False})

@@ -16,7 +16,7 @@ Public Class OfflineTests
         Return datKontakt.ToString("MMyyyydd", New DateTimeFormatInfo())
     End Function
 
-    Private ReadOnly strServerFehlt As String = Path.Combine(Path.GetTempPath(), "quabenor-server-" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly strServerFehlt As String = Path.Combine(TestOrdner, "quabenor-server-" & Guid.NewGuid.ToString("N"))
 
     <Fact>
     Public Sub ServerNichtErreichbar_WechselZurOfflineKopie_WarnungNach21Tagen()

@@ -9,10 +9,19 @@ Module TestUmgebung
     ' The repository root, seen from the test assembly (tests/QuabeNor.Tests/bin/Debug/net48).
     Public ReadOnly Wurzel As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(Dialoge).Assembly.Location), "..", "..", "..", "..", ".."))
     Public ReadOnly DatenOut As String = Path.Combine(Wurzel, "002_QuabeNor", "data", "out")
+    ' This run's folder in the temporary folder, which holds what the tests copy or make; removed when the
+    ' run ends.
+    Public ReadOnly TestOrdner As String = NeuerTestOrdner()
+
+    Private Function NeuerTestOrdner() As String
+        Dim strOrdner As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "quabenor-" & Guid.NewGuid.ToString("N"))).FullName
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() Directory.Delete(strOrdner, True)
+        Return strOrdner
+    End Function
 
     ''' <summary>Copies out/<name> (sample, server, CD) into a new folder and returns its path.</summary>
     Public Function KopieDaten(Optional ByVal strName As String = "sample") As String
-        Dim strZiel As String = Path.Combine(Path.GetTempPath(), "quabenor-" & Guid.NewGuid.ToString("N"))
+        Dim strZiel As String = Path.Combine(TestOrdner, "quabenor-" & Guid.NewGuid.ToString("N"))
         KopiereOrdner(Path.Combine(DatenOut, strName), strZiel)
         Return strZiel
     End Function
