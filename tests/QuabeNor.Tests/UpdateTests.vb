@@ -30,12 +30,7 @@ Public Class UpdateTests
                                          bolErinnerung = frmWeb.chkErinnerung.Checked
                                          Rufe(f, "butDetails_Click", f, EventArgs.Empty)
                                          bolDetails = frmWeb.txtLog.Visible
-                                         Rufe(f, "butAutomatischeAktivierung_Click", f, EventArgs.Empty)
-                                         Dim datEnde As Date = Now.AddSeconds(60)
-                                         Do Until frmWeb.butBeenden.Visible OrElse Now > datEnde
-                                             Application.DoEvents()
-                                             Thread.Sleep(20)
-                                         Loop
+                                         UpdateAbwarten(frmWeb)
                                          lstStatus = frmWeb.dtUpdateLizenzen.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Status"))).ToList
                                          strLog = frmWeb.txtLog.Text
                                          Rufe(f, "butMeldungenLogfile_Click", f, EventArgs.Empty)
@@ -76,12 +71,7 @@ Public Class UpdateTests
             Using aktDialoge As New Dialoge(Klicke(Sub(f)
                                                        Dim frmWeb As frmLokalWebUpdate = CType(f, frmLokalWebUpdate)
                                                        Rufe(f, "butDetails_Click", f, EventArgs.Empty)
-                                                       Rufe(f, "butAutomatischeAktivierung_Click", f, EventArgs.Empty)
-                                                       Dim datEnde As Date = Now.AddSeconds(60)
-                                                       Do Until frmWeb.butBeenden.Visible OrElse Now > datEnde
-                                                           Application.DoEvents()
-                                                           Thread.Sleep(20)
-                                                       Loop
+                                                       UpdateAbwarten(frmWeb)
                                                        strLog = frmWeb.txtLog.Text
                                                        bolBedienbar = frmWeb.butBeenden.Visible AndAlso frmWeb.Enabled
                                                        Rufe(f, "butBeenden_Click", f, EventArgs.Empty)
@@ -243,6 +233,16 @@ Public Class UpdateTests
     Private Shared Function Seitenindex(ByVal strOrdner As String, ByVal strID As String) As String
         Return String.Join("|", GetUpdateServerFileIndex(strID, strOrdner).dsIndex.Tables("staArtikelInhaltSeiten").Rows.Cast(Of DataRow).OrderBy(Function(r) r("Seite")).Select(Function(r) CStr(r("Inhalt"))))
     End Function
+
+    ''' <summary>Starts the update as its button does and lets the window run until it offers Beenden again (60 s at most).</summary>
+    Private Shared Sub UpdateAbwarten(ByVal frmWeb As frmLokalWebUpdate)
+        Rufe(frmWeb, "butAutomatischeAktivierung_Click", frmWeb, EventArgs.Empty)
+        Dim datEnde As Date = Now.AddSeconds(60)
+        Do Until frmWeb.butBeenden.Visible OrElse Now > datEnde
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+    End Sub
 
     ''' <summary>An answer that works the dialog once its own message loop runs, so that the dialogs it opens are answered too.</summary>
     Private Shared Function Klicke(ByVal aktAktion As Action(Of Form)) As Action(Of Form)
