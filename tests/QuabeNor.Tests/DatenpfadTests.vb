@@ -24,10 +24,6 @@ Public Class DatenpfadTests
             End Try
         End Sub
 
-    Private Shared Function LeererOrdner() As String
-        Return Directory.CreateDirectory(Path.Combine(TestOrdner, "quabenor-" & Guid.NewGuid.ToString("N"))).FullName
-    End Function
-
     <Fact>
     Public Sub LokalerOrdnerMitDaten_UngueltigeLizenzenWerdenGeloescht()
         RegistryLeeren()

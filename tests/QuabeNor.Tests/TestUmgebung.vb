@@ -19,9 +19,14 @@ Module TestUmgebung
         Return strOrdner
     End Function
 
+    ''' <summary>A new empty folder in this run's folder.</summary>
+    Public Function LeererOrdner() As String
+        Return Directory.CreateDirectory(Path.Combine(TestOrdner, "quabenor-" & Guid.NewGuid.ToString("N"))).FullName
+    End Function
+
     ''' <summary>Copies out/<name> (sample, server, CD) into a new folder and returns its path.</summary>
     Public Function KopieDaten(Optional ByVal strName As String = "sample") As String
-        Dim strZiel As String = Path.Combine(TestOrdner, "quabenor-" & Guid.NewGuid.ToString("N"))
+        Dim strZiel As String = LeererOrdner()
         KopiereOrdner(Path.Combine(DatenOut, strName), strZiel)
         Return strZiel
     End Function

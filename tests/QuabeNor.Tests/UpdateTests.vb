@@ -198,7 +198,7 @@ Public Class UpdateTests
     <Fact>
     Public Sub FileCopy_KopiertDenOrdnerMitFortschrittUndLog()
         Dim strQuelle As String = Path.Combine(KopieDaten("CD"), "Daten")
-        Dim strZiel As String = Directory.CreateDirectory(Path.Combine(TestOrdner, "quabenor-" & Guid.NewGuid.ToString("N"))).FullName
+        Dim strZiel As String = LeererOrdner()
         Dim strFortschritt As String = ""
         Using frmKopie As New frmFileCopy With {.strQuellPfad = strQuelle, .strPfad = strZiel, .strDatei = "OL"},
               aktDialoge As New Dialoge(Klicke(Sub(f)
