@@ -90,13 +90,12 @@ Public Class ErststartTests
                                      If aktForm Is Nothing OrElse Not aktForm.Visible OrElse Not Application.MessageLoop Then Exit Sub
                                      uhr.Stop()
                                      StarteHauptfenster(aktForm, DialogResult.OK)
-                                     Dim klick = Sub(strKey As String) Rufe(aktForm, "MainUltraToolbarsManager_ToolClick", aktForm.MainUltraToolbarsManager, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(aktForm.MainUltraToolbarsManager.Tools(strKey)))
                                      Try
-                                         klick("mnuInhaltsverzeichnisAnzeigen")
+                                         MenueTests.Klick(aktForm, "mnuInhaltsverzeichnisAnzeigen")
                                      Catch ex As TargetInvocationException
                                          exAnzeigen = ex.InnerException
                                      End Try
-                                     klick("mnuFensterAlle")
+                                     MenueTests.Klick(aktForm, "mnuFensterAlle")
                                      bolLaeuft = aktForm.Visible AndAlso Not aktForm.IsDisposed
                                      aktForm.Close()
                                  End Sub

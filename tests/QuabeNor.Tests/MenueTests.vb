@@ -6,7 +6,7 @@ Imports Microsoft.Win32
 Public Class MenueTests
 
     ' A click on the menu tool strKey.
-    Private Shared Sub Klick(ByVal aktFrmHaupt As frmHaupt, ByVal strKey As String)
+    Friend Shared Sub Klick(ByVal aktFrmHaupt As frmHaupt, ByVal strKey As String)
         Rufe(aktFrmHaupt, "MainUltraToolbarsManager_ToolClick", aktFrmHaupt.MainUltraToolbarsManager, New ToolClickEventArgs(aktFrmHaupt.MainUltraToolbarsManager.Tools(strKey)))
     End Sub
 
