@@ -251,7 +251,7 @@ Partial Public Class frmDBEingabe
             objDBPfadeRow.EndEdit()
             dtDBPfade.Rows.Add(objDBPfadeRow)
 
-            If objDBPfadeRowOrginal("Offline") <> "" Then
+            If Not IsDBNull(objDBPfadeRowOrginal("Offline")) AndAlso objDBPfadeRowOrginal("Offline") <> "" Then
                 lngZaehler = lngZaehler + 1
                 objDBPfadeRow = dtDBPfade.NewRow
                 objDBPfadeRow.BeginEdit()
