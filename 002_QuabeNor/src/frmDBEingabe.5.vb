@@ -191,7 +191,7 @@ Partial Public Class frmDBEingabe
 		' must be set first.
 		If txtPfadServer.Text = "" Then
 			MsgBox("Bitte wählen Sie zuerst den Server-Pfad!", MsgBoxStyle.Critical)
-			butPfadSuchen.Focus()
+			butPfadServerSuchen.Focus()
 			Exit Sub
 		End If
 
