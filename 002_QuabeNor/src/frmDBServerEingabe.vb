@@ -95,7 +95,8 @@ Public Class frmDBServerEingabe
 
             drDatenbankRue.BeginEdit()
 
-            drDatenbankRue("IDDatenbank") = GetLastIDDatenbank()
+            strIDDatenbank = GetLastIDDatenbank()
+            drDatenbankRue("IDDatenbank") = strIDDatenbank
             drDatenbankRue("IDArt") = 2
             drDatenbankRue("Lizenzart") = "Server"
             drDatenbankRue("Pfad") = txtPfad.Text
