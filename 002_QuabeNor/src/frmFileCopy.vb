@@ -57,7 +57,12 @@ Public Class frmFileCopy
 
             ' Only top-level files are taken. An empty folder leaves Maximum at 0 and writes an
             ' empty log.
-            strFiles = System.IO.Directory.GetFiles(strQuellPfad, "*.*")
+            Try
+                strFiles = System.IO.Directory.GetFiles(strQuellPfad, "*.*")
+            Catch
+                objWriter.Close()
+                Throw
+            End Try
             intAnzahl = strFiles.GetLongLength(0)
             proDateien.Maximum = intAnzahl
 
@@ -76,6 +81,7 @@ Public Class frmFileCopy
 
                 Catch objException As Exception
                     txtLog.Text = CStr(Now) & " " & strActualname & " " & objException.Message & vbNewLine & txtLog.Text
+                    bolError = True
                 End Try
 
                 intAnzahl = intAnzahl + 1
@@ -92,8 +98,12 @@ Public Class frmFileCopy
 
             bolSchliessen = True
             ' Readable by the caller after the form closes.
-            strMeldung = "kopiert"
-            lblBitteWarten.Text = "Daten wurden kopiert!"
+            If bolError = False Then
+                strMeldung = "kopiert"
+                lblBitteWarten.Text = "Daten wurden kopiert!"
+            Else
+                lblBitteWarten.Text = "Nicht alle Daten wurden kopiert!"
+            End If
             butBeenden.Visible = True
         End If
     End Sub
