@@ -190,11 +190,12 @@ Partial Public Class frmHaupt
         Dim strReturn As String
         Dim strBez As String
 
-        ' The rows are sorted by Stichdatum DESC and each pass overwrites the values. What remains
-        ' comes from the last row, which has the earliest Stichdatum.
+        ' The rows are sorted by Stichdatum DESC and the loop stops after the first row, which
+        ' has the latest Stichdatum.
         For Each aktRow In rows
             strRelLink = aktRow.Item("InhaltLink")
             strBez = aktRow.Item("Bezeichnung")
+            Exit For
         Next
 
         ' strRelLink stays "" both when no production matches and when the matching row has an
