@@ -192,7 +192,7 @@ Partial Public Class frmLokalWebUpdate
                      "Falls Sie einen Proxy-Server verwenden, überprüfen Sie bitte die Daten unter Menü/Daten/Proxy Einstellungen.", MsgBoxStyle.Critical)
             Cursor.Current = Cursors.Default
 
-            aktRENBEDORService.Dispose()
+            If aktRENBEDORService IsNot Nothing Then aktRENBEDORService.Dispose()
 
             txtLog.Text = CDate(Now) & " Die Verbindung mit dem RENBEDOR-Service konnte nicht hergestellt werden." & vbNewLine & txtLog.Text
             Application.DoEvents()
@@ -255,7 +255,7 @@ Partial Public Class frmLokalWebUpdate
 
     Private Sub butMeldungenLogfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butMeldungenLogfile.Click
         Dim dlgSave As SaveFileDialog
-        Dim streamData As StreamWriter
+        Dim streamData As StreamWriter = Nothing
 
         dlgSave = New SaveFileDialog
 
@@ -284,6 +284,7 @@ Partial Public Class frmLokalWebUpdate
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical)
             Finally
+                If streamData IsNot Nothing Then streamData.Close()
                 Cursor = Cursors.Default
             End Try
         End If
@@ -380,6 +381,9 @@ Partial Public Class frmLokalWebUpdate
             cmdData.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message)
+            connData.Close()
+            connData.Dispose()
+            Return
         Finally
             datAdapter.Dispose()
             cmdData.Dispose()
