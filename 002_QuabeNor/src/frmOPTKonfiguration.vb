@@ -22,20 +22,20 @@ Public Class frmOPTKonfiguration
     Private Sub Datenlesen()
 
         Try
-            ' The key is opened writable even though only read here; without write rights on
-            ' LocalMachine this throws, and the user sees only the exception type.
-            Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\\QuabeNor", True)
+            ' The key is opened read-only because it is only read here, so reading also works
+            ' without write rights on LocalMachine.
+            Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\\QuabeNor", False)
             If Not regKey Is Nothing Then
-                ' A missing registry value makes GetValue return Nothing and ToString throw; the
-                ' empty Catch then leaves that field and every later one unfilled.
+                ' A missing registry value is read as an empty string, so the remaining fields
+                ' are still filled.
                 Try
-                    txtSYSProxyServer.Text = regKey.GetValue("ProxyServer").ToString
-                    txtSYSProxyUser.Text = regKey.GetValue("ProxyUser").ToString
-                    txtSYSProxyPassword.Text = strDecrypt(regKey.GetValue("ProxyPassword").ToString)
+                    txtSYSProxyServer.Text = regKey.GetValue("ProxyServer", "").ToString
+                    txtSYSProxyUser.Text = regKey.GetValue("ProxyUser", "").ToString
+                    txtSYSProxyPassword.Text = strDecrypt(regKey.GetValue("ProxyPassword", "").ToString)
                     ' Copying into the confirmation box lets loaded values pass the match check
                     ' when saving.
                     txtSYSProxyPassword2.Text = txtSYSProxyPassword.Text
-                    txtSYSProxyDomain.Text = regKey.GetValue("ProxyDomain").ToString
+                    txtSYSProxyDomain.Text = regKey.GetValue("ProxyDomain", "").ToString
                 Catch exx As Exception
 
                 End Try
@@ -57,8 +57,9 @@ Public Class frmOPTKonfiguration
             MsgBox("Die Passwörter sind nicht ident!", 16)
             txtSYSProxyPassword.Focus()
         Else
+            Dim regKey As RegistryKey = Nothing
             Try
-                Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\\QuabeNor", True)
+                regKey = Registry.LocalMachine.OpenSubKey("Software\\QuabeNor", True)
                 If regKey Is Nothing Then
                     regKey = Registry.LocalMachine.CreateSubKey("Software\\QuabeNor")
                 End If
@@ -82,7 +83,7 @@ Public Class frmOPTKonfiguration
             Catch ex As Exception
                 MsgBox(ex.GetType.ToString)
             Finally
-
+                If Not regKey Is Nothing Then regKey.Close()
             End Try
         End If
 
