@@ -376,7 +376,7 @@ Public Class frmOeffnen
                         Case "7"
                             OpenRTF(oneNode.DataKey, Me.aktfrmHaupt)
                         Case Else
-                            Me.aktfrmHaupt.FindNode(Me.tvInhalt.ActiveNode.DataKey)
+                            Me.aktfrmHaupt.FindNode(oneNode.DataKey)
                             OpenPDF(oneNode.Tag, oneNode.Text, Me.aktfrmHaupt, False)
                     End Select
 
