@@ -84,7 +84,7 @@ Public Class frmPDF
 		'Datei in der Eingabe und Artikelnummer ok
 		If System.IO.File.Exists(strPDFFile) Then
 			strPathExt = System.IO.Path.GetExtension(strPDFFile)
-			strPathExt = Replace(strPathExt, ".", "")
+			strPathExt = LCase(Replace(strPathExt, ".", ""))
 			Dim strInhalt As String
 			Dim dtSuchIndex As DataTable
 
@@ -270,10 +270,12 @@ Public Class frmPDF
 						Process.Start("xdg-open", BVOpfad)
 					Else
 						strDatei2laden = ""
-						files = System.IO.Directory.GetFiles(BVOdatei, BVONummer & "*.cdr")
-						For Each strDateiLetzte In files
-							strDatei2laden = strDateiLetzte
-						Next
+						If BVONummer <> "" Then
+							files = System.IO.Directory.GetFiles(BVOdatei, BVONummer & "*.cdr")
+							For Each strDateiLetzte In files
+								strDatei2laden = strDateiLetzte
+							Next
+						End If
 
 						If System.IO.File.Exists(strDatei2laden) Then
 							Process.Start("xdg-open", strDatei2laden)
@@ -286,6 +288,7 @@ Public Class frmPDF
 				End If
 			End If
 		Catch ex As Exception
+			MsgBox(ex.Message)
 		End Try
 	End Sub
 
