@@ -114,11 +114,11 @@ Module modDaten
 
         For Each drSU In dtMEHeader.Rows
 
-            ' InStr returns 0 only when the remembered header number occurs nowhere in this
-            ' NUMMER. For example, after header "2.1" produced exception rows, "2.1.3" is skipped
-            ' and "2.2" turns output back on. This relies on the ORDER BY NUMMER in the header
+            ' InStr returns 1 only when this NUMMER begins with the remembered header number and
+            ' a dot. For example, after header "2.1" produced exception rows, "2.1.3" is skipped
+            ' and "2.10" or "2.2" turns output back on. This relies on the ORDER BY NUMMER in the header
             ' query, so that sub-entries follow their header directly.
-            If Not ok AndAlso InStr(drSU.Item("NUMMER"), strLastMEHeader) = 0 Then
+            If Not ok AndAlso InStr(drSU.Item("NUMMER"), strLastMEHeader & ".") <> 1 Then
                 ' wieder MEHEADER
                 strLastMEHeader = ""
                 ok = True
@@ -287,7 +287,7 @@ Module modDaten
                 For Each drMEZeile In dr
                     strLastMEHeader = drSU.Item("NUMMER")
                     ' Once a header has exception rows, ok stays False and the following headers
-                    ' whose NUMMER contains this header's NUMMER are left out. The exception rows
+                    ' whose NUMMER begins with this header's NUMMER and a dot are left out. The exception rows
                     ' stand in their place in the table of contents.
                     ok = False
                     drNewRow = dtInhaltsverzeichnis.NewRow
