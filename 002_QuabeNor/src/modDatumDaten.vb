@@ -13,7 +13,7 @@ Friend Module modDatumDaten
         lastDatenStichdatum = GetLastDatenStichdatum(strIDLizenzen)
         dbLastUpdateDatum = GetDBLastUpdateDatum(strIDLizenzen)
 
-        ' Without a production date the result stays Nothing, even when Aenderung holds a value.
+        ' Without a production date the result is the stored Aenderung, which may be Nothing.
         If lastDatenStichdatum <> Nothing Then
             If dbLastUpdateDatum = Nothing Then
                 utStichDatum = lastDatenStichdatum
@@ -22,6 +22,8 @@ Friend Module modDatumDaten
             Else
                 utStichDatum = lastDatenStichdatum
             End If
+        Else
+            utStichDatum = dbLastUpdateDatum
         End If
 
         Return utStichDatum
@@ -219,6 +221,7 @@ GetDBLastUpdateDatum_Ende:
 
                 dbrDataAdapter.Update(dtbDaten)
                 dtbDaten.AcceptChanges()
+                bolSet = True
 
                 dbrCommandBuilder.Dispose()
                 dbrDataAdapter.Dispose()
