@@ -10,6 +10,7 @@ Module modForm
 		
 		If FormIsLoaded(strFormName, frmAktuell) = False Then
 			SChildform = New System.Windows.Forms.Form
+			SChildform.Name = strFormName
 			SChildform.MdiParent = frmAktuell
 			SChildform.ControlBox = False
 			SChildform.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
