@@ -133,10 +133,17 @@ Module modFormStart
         Dim strAllValues As String
 
         'Formdaten merken
-        aktTop = aktForm.Top
-        aktLeft = aktForm.Left
-        aktWidth = aktForm.Width
-        aktHeight = aktForm.Height
+        If aktForm.WindowState = System.Windows.Forms.FormWindowState.Minimized Then
+            aktTop = aktForm.RestoreBounds.Top
+            aktLeft = aktForm.RestoreBounds.Left
+            aktWidth = aktForm.RestoreBounds.Width
+            aktHeight = aktForm.RestoreBounds.Height
+        Else
+            aktTop = aktForm.Top
+            aktLeft = aktForm.Left
+            aktWidth = aktForm.Width
+            aktHeight = aktForm.Height
+        End If
 
         ' For these Int32-based enums, GetHashCode gives the numeric value; Maximized gives 2.
         intStartPosition = aktForm.StartPosition.GetHashCode
