@@ -89,9 +89,9 @@ Module modGetCheckDatenpfad
 
                 aktDatenpfade.strServerPfad = aktSearchDatenpfad.strServerPfad
                 aktDatenpfade.strOfflinePfad = aktSearchDatenpfad.strOfflinePfad
-                ' "NO" means no date. Any other value must be eight digits in MMyyyydd order, or
-                ' ParseExact throws. For example, "03202415" gives 15 March 2024.
-                If aktSearchDatenpfad.strServerDatum <> "NO" Then
+                ' "NO" or an empty value means no date. Any other value must be eight digits in
+                ' MMyyyydd order, or ParseExact throws. For example, "03202415" gives 15 March 2024.
+                If aktSearchDatenpfad.strServerDatum <> "NO" AndAlso aktSearchDatenpfad.strServerDatum <> "" Then
                     aktDatenpfade.datServerDatum = DateTime.ParseExact(aktSearchDatenpfad.strServerDatum, "MMyyyydd", New System.Globalization.DateTimeFormatInfo())
                 End If
                 aktDatenpfade.bolServerPfad = True
@@ -164,7 +164,7 @@ Module modGetCheckDatenpfad
             Next
             dsDatenbanken.AcceptChanges()
 
-            Datenschreiben()
+            bolReturn = Datenschreiben()
             dsDatenbanken.Dispose()
 
         End If
