@@ -184,23 +184,22 @@ Module modGetSetRegistry
         Dim RegistryKey As Microsoft.Win32.RegistryKey
 
         Try
-            RegistryKey = Registry.LocalMachine.OpenSubKey("Software\\QuabeNor", True)
+            RegistryKey = Registry.LocalMachine.OpenSubKey("Software\\QuabeNor", False)
 
             If Not RegistryKey Is Nothing Then
                 Try
 
-                    ' The fields are cleared first. The four reads stop at the first missing
-                    ' value, so every field after it stays "" and no value from an earlier call is
-                    ' kept.
+                    ' The fields are cleared first, so no value from an earlier call is kept. A
+                    ' missing value is read as "", so the fields after it are still filled.
                     strSYSProxyServer = ""
                     strSYSProxyUser = ""
                     strSYSProxyPassword = ""
                     strSYSProxyDomain = ""
 
-                    strSYSProxyServer = RegistryKey.GetValue("ProxyServer").ToString
-                    strSYSProxyUser = RegistryKey.GetValue("ProxyUser").ToString
-                    strSYSProxyPassword = strDecrypt(RegistryKey.GetValue("ProxyPassword").ToString)
-                    strSYSProxyDomain = RegistryKey.GetValue("ProxyDomain").ToString
+                    strSYSProxyServer = RegistryKey.GetValue("ProxyServer", "").ToString
+                    strSYSProxyUser = RegistryKey.GetValue("ProxyUser", "").ToString
+                    strSYSProxyPassword = strDecrypt(RegistryKey.GetValue("ProxyPassword", "").ToString)
+                    strSYSProxyDomain = RegistryKey.GetValue("ProxyDomain", "").ToString
 
                 Catch exc As Exception
 
