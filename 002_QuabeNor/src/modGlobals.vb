@@ -102,13 +102,14 @@ Module modGlobals
         ' here.
         Dim frmHaupt As New frmHaupt
         AddHandler System.Windows.Forms.Application.ThreadException, AddressOf Programmfehler
-        ' An exception from GetFormStart or from the message loop is only stored in Fehler, and
-        ' Main then returns without showing anything.
+        ' An exception from GetFormStart or from the message loop is stored in Fehler and shown
+        ' in a message box before Main returns.
         Try
             GetFormStart(frmHaupt)
             System.Windows.Forms.Application.Run(frmHaupt)
         Catch Ex As Exception
             Fehler = Ex
+            System.Windows.Forms.MessageBox.Show(Ex.ToString())
         End Try
 
     End Sub
