@@ -54,13 +54,15 @@ Module modOpenFile
         'suchen, ob bei strAnwendung nach der Anwendung der Platzhalter auftritt
         intPos = InStr(1, strAnwendung, "%1")
 
-        ' Keeps only the program part before "%1" and quotes it again. "C:\P\a.exe" "%1" becomes
+        ' Keeps the program and any switches before "%1"; an unquoted program is quoted. "C:\P\a.exe" "%1" becomes
         ' "C:\P\a.exe". Any arguments after %1 are dropped.
         If intPos > 0 Then
             'Falls JA - Anwendungsnamen extrahieren
             strAnwendung = strAnwendung.Substring(0, intPos - 1)
-            strAnwendung = Replace(strAnwendung, Chr(34), "")
-            strAnwendung = Chr(34) & Trim(strAnwendung) & Chr(34) & " "
+            If (Len(strAnwendung) - Len(Replace(strAnwendung, Chr(34), ""))) Mod 2 = 1 Then strAnwendung = strAnwendung.Remove(strAnwendung.LastIndexOf(Chr(34)))
+            strAnwendung = Trim(strAnwendung)
+            If InStr(strAnwendung, Chr(34)) = 0 Then strAnwendung = Chr(34) & strAnwendung & Chr(34)
+            strAnwendung = strAnwendung & " "
         End If
 
 
