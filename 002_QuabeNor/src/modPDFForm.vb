@@ -52,8 +52,8 @@ Module modPDFForm
 					
 					
 					strFileExtension = System.IO.Path.GetExtension(strPDFPfad)
-					' The comparison is case-sensitive here, so "PDF" goes to MakeFileOpen.
-					strFileExtension = Replace(strFileExtension, ".", "")
+					' The extension is lower-cased here, so "PDF" is handled like "pdf".
+					strFileExtension = LCase(Replace(strFileExtension, ".", ""))
 					
 					If strFileExtension = "pdf" Or strFileExtension = "fgp" Then
 						
@@ -163,7 +163,7 @@ Module modPDFForm
 				
 				
 				strFileExtension = System.IO.Path.GetExtension(strPDFPfad)
-				strFileExtension = Replace(strFileExtension, ".", "")
+				strFileExtension = LCase(Replace(strFileExtension, ".", ""))
 				
 				If strFileExtension = "pdf" Or strFileExtension = "fgp" Then
 					
