@@ -7,6 +7,7 @@ Module modPDFManipulate
     Public Function PDFMerge(ByVal strOriginalFile1 As String, ByVal strOriginalFile2 As String, ByVal strFilename As String) As Boolean
         Dim lngDocument1 As Long
         Dim lngDocument2 As Long
+        Dim bolResult As Boolean = True
         Dim p_qp As iSED.QuickPDF
 
         p_qp = CreateObject("iSED.QuickPDF")
@@ -35,9 +36,11 @@ Module modPDFManipulate
             p_qp.RemoveDocument(lngDocument1)
         Catch ex As Exception
             MsgBox(ex.Message)
+            bolResult = False
         End Try
 
         p_qp = Nothing
+        Return bolResult
     End Function
 
     Public Function PDFSetPassword(ByVal strOriginalFile As String, ByVal strFilename As String) As Boolean
@@ -84,6 +87,7 @@ Module modPDFManipulate
         Dim shtRotation As Short
         Dim lngPageWidth As Long
         Dim lngPageHeight As Long
+        Dim bolResult As Boolean = True
 
         p_qp = CreateObject("iSED.QuickPDF")
         p_qp.UnlockKey("YOUR_QUICKPDF_LICENSE_KEY")
@@ -149,10 +153,11 @@ Module modPDFManipulate
             strPDFString = p_qp.SaveToString
 
         Catch ex As Exception
-
+            bolResult = False
         End Try
 
         p_qp = Nothing
+        Return bolResult
     End Function
 
 
