@@ -177,9 +177,9 @@ Module modSuchen
             Return strResults
         End Try
 
-        ' Splitting on single spaces turns a double space into an empty word, and its pattern "%%"
-        ' matches every page of the article.
-        strSearchSplit = Split(strSearch, " ")
+        ' Empty words from doubled, leading or trailing spaces are dropped, since their pattern "%%"
+        ' would match every page of the article.
+        strSearchSplit = strSearch.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
         lngSeite = 0
         'Aufbauen des Search Index
         dtSearchIndexSeiten.Columns.Add("IDArtikel", Type.GetType("System.String"))
@@ -205,7 +205,7 @@ Module modSuchen
                 myAdapter = New OleDb.OleDbDataAdapter(myCMD)
                 myAdapter.Fill(dtSuchergebnisse)
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             Finally
                 myAdapter.Dispose()
                 myCMD.Dispose()
