@@ -882,7 +882,7 @@ Module modUpdateAbgleich
                 For Each col In dsServer.Tables("staProduktVersionen").Columns
 
                     If col.ColumnName = "Titel" Then
-                        If drServer(col.ColumnName) = "Bestimmungen für den EWR" Then
+                        If Not IsDBNull(drServer(col.ColumnName)) AndAlso drServer(col.ColumnName) = "Bestimmungen für den EWR" Then
                             drServer(col.ColumnName) = "Bestimmungen für den EWR"
                         End If
                     End If
