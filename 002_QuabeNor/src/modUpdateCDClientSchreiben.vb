@@ -45,6 +45,9 @@ Module modUpdateCDClientSchreiben
 			myConnSeitenIndex.Open()
 		Catch ex As Exception
 			MsgBox(ex.Message)
+			If myConnData IsNot Nothing Then myConnData.Dispose()
+			If myConnIndex IsNot Nothing Then myConnIndex.Dispose()
+			If myConnSeitenIndex IsNot Nothing Then myConnSeitenIndex.Dispose()
 			Exit Function
 		End Try
 
@@ -57,21 +60,25 @@ Module modUpdateCDClientSchreiben
 		' The order keeps referenced rows ahead of the rows that name them. Product groups come
 		' before tables of contents and structures, which hold IDProduktgruppe. Article groups
 		' come before the news tables, which hold IDArtikelgruppe.
-		WriteProduktgruppe()
-		WriteInhalt()
-		WriteStruktur()
-		WriteArtikelgruppe()
-		WriteAktuellStrasse()
-		WriteAktuellSchiene()
+		Try
+			WriteProduktgruppe()
+			WriteInhalt()
+			WriteStruktur()
+			WriteArtikelgruppe()
+			WriteAktuellStrasse()
+			WriteAktuellSchiene()
 
-		' Reached only when all six steps return without throwing.
-		myConnData.Close()
-		myConnIndex.Close()
-		myConnSeitenIndex.Close()
+			WriteUpdateCDClient = True
+		Finally
+			' Runs whether or not the six steps return without throwing.
+			myConnData.Close()
+			myConnIndex.Close()
+			myConnSeitenIndex.Close()
 
-		myConnData.Dispose()
-		myConnIndex.Dispose()
-		myConnSeitenIndex.Dispose()
+			myConnData.Dispose()
+			myConnIndex.Dispose()
+			myConnSeitenIndex.Dispose()
+		End Try
 
 	End Function
 
