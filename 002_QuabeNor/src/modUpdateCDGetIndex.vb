@@ -30,6 +30,7 @@ Module modUpdateCDGetIndex
             myConnDataSeite.Open()
         Catch ex As Exception
             GetUpdateServerFileIndex.strMeldung = ex.Message
+            If myConnDataVolltext IsNot Nothing Then myConnDataVolltext.Dispose()
             Exit Function
         End Try
         Try
