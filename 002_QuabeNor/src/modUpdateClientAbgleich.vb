@@ -34,6 +34,7 @@ Module modUpdateClientAbgleich
         ' through it.
         myConnData.Close()
         myConnData.Dispose()
+        GetUpdateClientDaten = True
     End Function
 
 
