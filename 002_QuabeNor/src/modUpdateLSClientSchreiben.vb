@@ -58,6 +58,7 @@ Module modUpdateLSClientSchreiben
 
 		Catch expDB As Exception
 			MsgBox(expDB.Message)
+			Call CloseConnections()
 			Exit Function
 		End Try
 
@@ -67,30 +68,38 @@ Module modUpdateLSClientSchreiben
 		frmAktLokalServerUpdate = aktfrmLokalServerUpdate
 		strAktServerPfad = strServerPfad
 		strAktOfflinePfad = strOfflinePfad
-		'Produktgruppen aktualisieren
-		Call WriteProduktgruppe()
-		'Hier erfolgt das Update der PDF-Dateien
-		Call WriteInhalt()
-		' WriteStruktur runs after the product groups. Its structures carry IDProduktgruppe, and
-		' its versions and version articles refer to the structures and versions written in the
-		' same call, in that order.
-		Call WriteStruktur()
-		'Artikelgruppen
-		Call WriteArtikelgruppe()
-		'RENBEDOR Aktuell Straße
-		Call WriteAktuellStrasse()
-		Call WriteAktuellSchiene()
-
-		' The connections are only closed after all steps. An exception thrown inside a step
-		' leaves them open.
-		myConnData.Close()
-		myConnIndex.Close()
-		myConnSeitenIndex.Close()
-		myConnData.Dispose()
-		myConnIndex.Dispose()
-		myConnSeitenIndex.Dispose()
+		Try
+			'Produktgruppen aktualisieren
+			Call WriteProduktgruppe()
+			'Hier erfolgt das Update der PDF-Dateien
+			Call WriteInhalt()
+			' WriteStruktur runs after the product groups. Its structures carry IDProduktgruppe, and
+			' its versions and version articles refer to the structures and versions written in the
+			' same call, in that order.
+			Call WriteStruktur()
+			'Artikelgruppen
+			Call WriteArtikelgruppe()
+			'RENBEDOR Aktuell Straße
+			Call WriteAktuellStrasse()
+			Call WriteAktuellSchiene()
+			WriteUpdateLSClient = True
+		Finally
+			' The connections are closed after all steps, also when a step throws.
+			myConnData.Close()
+			myConnIndex.Close()
+			myConnSeitenIndex.Close()
+			myConnData.Dispose()
+			myConnIndex.Dispose()
+			myConnSeitenIndex.Dispose()
+		End Try
 
 	End Function
+
+	Private Sub CloseConnections()
+		If myConnData IsNot Nothing Then myConnData.Dispose()
+		If myConnIndex IsNot Nothing Then myConnIndex.Dispose()
+		If myConnSeitenIndex IsNot Nothing Then myConnSeitenIndex.Dispose()
+	End Sub
 
 	Private Sub subMeldung(ByVal strMeldung As String)
 
