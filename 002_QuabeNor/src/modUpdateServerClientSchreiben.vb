@@ -68,6 +68,9 @@ Module modUpdateServerClientSchreiben
 
         Catch myException
             MsgBox(myException.Message)
+            If Not myConnData Is Nothing Then myConnData.Close()
+            If Not myConnIndex Is Nothing Then myConnIndex.Close()
+            If Not myConnSeitenIndex Is Nothing Then myConnSeitenIndex.Close()
             Exit Function
         End Try
 
@@ -87,21 +90,24 @@ Module modUpdateServerClientSchreiben
         ' because tables of contents and structures carry IDProduktgruppe. Inside WriteStruktur,
         ' structures precede exceptions and versions, and versions precede their articles. Article
         ' groups are written before their articles.
-        WriteProduktgruppe()
-        WriteInhalt()
-        WriteStruktur()
-        WriteArtikelgruppe()
-        WriteAktuellStrasse()
-        WriteAktuellSchiene()
+        Try
+            WriteProduktgruppe()
+            WriteInhalt()
+            WriteStruktur()
+            WriteArtikelgruppe()
+            WriteAktuellStrasse()
+            WriteAktuellSchiene()
+            WriteUpdateServerClient = True
+        Finally
+            ' The connections are closed after the last writer has returned or when a writer throws.
+            myConnData.Close()
+            myConnIndex.Close()
+            myConnSeitenIndex.Close()
 
-        ' The connections are closed only after the last writer has returned.
-        myConnData.Close()
-        myConnIndex.Close()
-        myConnSeitenIndex.Close()
-
-        myConnData.Dispose()
-        myConnIndex.Dispose()
-        myConnSeitenIndex.Dispose()
+            myConnData.Dispose()
+            myConnIndex.Dispose()
+            myConnSeitenIndex.Dispose()
+        End Try
     End Function
 
     ''' <summary>
@@ -158,8 +164,11 @@ Module modUpdateServerClientSchreiben
         ' FileMode.Create truncates a .tmp file left over from an aborted run instead of appending
         ' to it.
         Dim objFileStream As New System.IO.FileStream(strFilenameNewTMP, FileMode.Create)
-        objFileStream.Write(aktUpdateWebFileDetail.bytFile, 0, aktUpdateWebFileDetail.bytFile.Length)
-        objFileStream.Close()
+        Try
+            objFileStream.Write(aktUpdateWebFileDetail.bytFile, 0, aktUpdateWebFileDetail.bytFile.Length)
+        Finally
+            objFileStream.Close()
+        End Try
 
         Dim myFileInfo As New FileInfo(strFilenameNewTMP)
         ' The written length must exactly equal the size reported by the service. For example,
@@ -1349,9 +1358,9 @@ Module modUpdateServerClientSchreiben
         For Each myRow In dsUpdate.Tables("staProduktgruppenArtikelgruppenArtikel").Rows
             strSuccess = True
 
-            ' The download condition tests IDArtikel, and ArtikelLink is appended to strSYSDBPfad
-            ' as it stands.
-            If myRow("upDownload") = True AndAlso Not IsDBNull(myRow("IDArtikel")) Then
+            ' The download condition tests IDArtikel and ArtikelLink, and ArtikelLink is appended
+            ' to strSYSDBPfad as it stands.
+            If myRow("upDownload") = True AndAlso Not IsDBNull(myRow("IDArtikel")) AndAlso Not IsDBNull(myRow("ArtikelLink")) Then
                 aktWriteClient = WriteFile("staProduktgruppenArtikelgruppenArtikel", myRow("IDArtikel"), strSYSDBPfad & myRow("ArtikelLink"), myRow("Bezeichnung"))
                 If aktWriteClient.strMeldung <> "" Then
                     strSuccess = False
@@ -1501,7 +1510,7 @@ Module modUpdateServerClientSchreiben
         For Each myRow In dsUpdate.Tables("pubRENBEDORAktuellStrasse").Rows
             strSuccess = True
 
-            If myRow("upDownload") = True AndAlso Not IsDBNull(myRow("IDArtikel")) Then
+            If myRow("upDownload") = True AndAlso Not IsDBNull(myRow("IDArtikel")) AndAlso Not IsDBNull(myRow("ArtikelLink")) Then
                 aktWriteClient = WriteFile("pubRENBEDORAktuellStrasse", myRow("IDArtikel"), strSYSDBPfad & myRow("ArtikelLink"), myRow("Bezeichnung"))
                 If aktWriteClient.strMeldung <> "" Then
                     strSuccess = False
@@ -1651,7 +1660,7 @@ Module modUpdateServerClientSchreiben
         For Each myRow In dsUpdate.Tables("pubRENBEDORAktuellSchiene").Rows
             strSuccess = True
 
-            If myRow("upDownload") = True AndAlso Not IsDBNull(myRow("IDArtikel")) Then
+            If myRow("upDownload") = True AndAlso Not IsDBNull(myRow("IDArtikel")) AndAlso Not IsDBNull(myRow("ArtikelLink")) Then
                 aktWriteClient = WriteFile("pubRENBEDORAktuellSchiene", myRow("IDArtikel"), strSYSDBPfad & myRow("ArtikelLink"), myRow("Bezeichnung"))
                 If aktWriteClient.strMeldung <> "" Then
                     strSuccess = False
