@@ -132,12 +132,8 @@ Public Class ErststartTests
     Public Sub NeuereSoftwareversionVerlangt_LadenVerweigert()
         RegistryLeeren()
         Dim strPfad = KopieDaten()
-        ' The data ask for client version 1.5 (the program is 1.0), written through the program's OleDb.
-        Dim asmProgramm = GetType(frmHaupt).Assembly
-        Dim conn As Object = Activator.CreateInstance(asmProgramm.GetType("System.Data.OleDb.OleDbConnection"), "Data Source='" & strPfad & "\RENBEDOR.fgd';")
-        conn.Open()
-        Activator.CreateInstance(asmProgramm.GetType("System.Data.OleDb.OleDbCommand"), "UPDATE vgSoftwareClient SET Version = 1.5", conn).ExecuteNonQuery()
-        conn.Close()
+        ' The data ask for client version 1.5 (the program is 1.0).
+        DatenAendern(strPfad, "UPDATE vgSoftwareClient SET Version = 1.5")
         PfadSpeichern(strPfad)
         Using aktFrmHaupt As New frmHaupt
             Dim lstMeldungen = StarteHauptfenster(aktFrmHaupt, DialogResult.OK)

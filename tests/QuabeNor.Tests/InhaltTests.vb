@@ -48,6 +48,21 @@ Public Class InhaltTests
     End Sub
 
     <Fact>
+    Public Sub Hauptbaum_NummerNachDenAusnahmenEinerUeberschriftBleibt()
+        RegistryLeeren()
+        Dim strPfad = KopieDaten()
+        ' "1.2.20" follows the exception entry of "1.2.2" and the "1.2.2.1" that it hides, in NUMMER order.
+        DatenAendern(strPfad, "INSERT INTO staProduktgruppenstruktur (IDProduktgruppenStruktur, IDProduktgruppe, KK, UU, RR, NUMMER, IDArt, Titel) VALUES (?, ?, ?, ?, ?, ?, ?, ?)",
+                     "ST-1.2.20", "PG-STRASSE", 1, 2, 20, "1.2.20", 3, "Nachträge")
+        Using aktFrmHaupt As New frmHaupt
+            aktFrmHaupt.Show()
+            LadeHinterDerPruefung(aktFrmHaupt, strPfad, 1)
+            Assert.Null(Knoten(aktFrmHaupt.tvInhalt.Nodes, "ST-1.2.2.1"))
+            Assert.Equal("1.2.20 - Nachträge", Knoten(aktFrmHaupt.tvInhalt.Nodes, "ST-1.2.20").Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Inhaltsfenster_VierReiterOeffnenUndFindenImHauptbaum()
         RegistryLeeren()
         Using aktFrmHaupt As New frmHaupt

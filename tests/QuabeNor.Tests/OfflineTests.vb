@@ -34,6 +34,19 @@ Public Class OfflineTests
     End Sub
 
     <Fact>
+    Public Sub ServerPfadOhneLetztenKontakt_StartetMitDemServer()
+        RegistryLeeren()
+        Dim strServer = KopieDaten("server")
+        Dim strMeldung As String = ""
+        RegDatenschreiben(strServer, "", strServer, "", "", strMeldung)
+        Using aktFrmHaupt As New frmHaupt
+            Dim lstMeldungen = StarteHauptfenster(aktFrmHaupt, DialogResult.OK)
+            Assert.StartsWith("Es ist ein Fehler mit der aktuellen Lizenz aufgetreten:", lstMeldungen.Single)
+            Assert.Equal(strServer, strSYSDBPfad)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OfflineNach3Monaten_BeendetSich()
         RegistryLeeren()
         PfadeSpeichern(strServerFehlt, strServerFehlt, KopieDaten(), Now.AddMonths(-3).AddDays(-1))

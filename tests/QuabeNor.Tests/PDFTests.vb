@@ -133,6 +133,11 @@ Public Class PDFTests
 
             Assert.Equal({Path.Combine(strDaten, "STR_1.1.2.1_Checkliste.txt")}, AussenZeilen(strLog, 1))
             Assert.Empty(aktFrmHaupt.MdiChildren.OfType(Of frmPDF))
+
+            ' a PDF whose extension is written in capitals opens in the viewer all the same
+            File.Copy(Path.Combine(strDaten, "STR_1.1.1.1_v2.pdf"), Path.Combine(strDaten, "GROSS.PDF"))
+            OpenPDF("PV-1.1.1.1-2|GROSS.PDF", "Richtlinie Produktgruppenzuteilung", aktFrmHaupt)
+            Assert.Equal("GROSS.PDF", aktFrmHaupt.MdiChildren.OfType(Of frmPDF).Single.strPDFName)
         End Using
     End Sub
 

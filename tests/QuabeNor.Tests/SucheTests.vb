@@ -25,6 +25,10 @@ Public Class SucheTests
             Assert.Equal("Frostschutz", aktPDF.txtSuchen.Text)
             Dim lstSeiten = aktPDF.tvVolltext.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToList
             Assert.NotEmpty(lstSeiten)
+            ' a space too many in the term adds no empty word, which every page would match
+            Dim dtSeiten As New DataTable
+            DoSearchIndexSeiten(dtSeiten, "Frostschutz ", aktPDF.strIDArtikel)
+            Assert.Equal({"Frostschutz"}, dtSeiten.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Wort"))).Distinct)
         End Using
     End Sub
 

@@ -121,6 +121,19 @@ Module TestUmgebung
         End While
     End Sub
 
+    ''' <summary>Runs strSQL with its values for the ? marks on RENBEDOR.fgd in strPfad, through the program's OleDb.</summary>
+    Public Sub DatenAendern(ByVal strPfad As String, ByVal strSQL As String, ParamArray werte() As Object)
+        Dim asmProgramm = GetType(frmHaupt).Assembly
+        Dim conn As Object = Activator.CreateInstance(asmProgramm.GetType("System.Data.OleDb.OleDbConnection"), "Data Source='" & strPfad & "\RENBEDOR.fgd';")
+        conn.Open()
+        Dim cmd As Object = Activator.CreateInstance(asmProgramm.GetType("System.Data.OleDb.OleDbCommand"), strSQL, conn)
+        For Each objWert In werte
+            cmd.Parameters.AddWithValue("?", objWert)
+        Next
+        cmd.ExecuteNonQuery()
+        conn.Close()
+    End Sub
+
     ''' <summary>Runs a private or protected member of a form as its event would.</summary>
     Public Function Rufe(ByVal objZiel As Object, ByVal strName As String, ParamArray args() As Object) As Object
         Return objZiel.GetType.GetMethod(strName, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(objZiel, args)
