@@ -95,7 +95,7 @@ Partial Public Class frmLokalWebUpdate
                 aktfrmHaupt.Datenloeschen()
                 aktfrmHaupt.Datenladen(False, strIDLizenzen)
             Catch ex As Exception
-                MsgBox(ex.Message, 16)
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             Finally
                 aktfrmSplash.Close()
                 aktfrmSplash.Dispose()

@@ -54,7 +54,7 @@ Public Class frmOPTKonfiguration
         Datenschreiben = False
         ' The comparison is case-sensitive, and two empty boxes pass.
         If txtSYSProxyPassword.Text <> txtSYSProxyPassword2.Text Then
-            MsgBox("Die Passwörter sind nicht ident!", 16)
+            MsgBox("Die Passwörter sind nicht ident!", MsgBoxStyle.Critical)
             txtSYSProxyPassword.Focus()
         Else
             Dim regKey As RegistryKey = Nothing
