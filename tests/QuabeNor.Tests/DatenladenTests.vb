@@ -1,6 +1,6 @@
 Imports Infragistics.Win.UltraWinTree
 
-' J6: the data load after the licence check.
+' The data load after the licence check.
 Public Class DatenladenTests
 
     Private Shared Function Texte(ByVal aktNodes As IEnumerable) As String()

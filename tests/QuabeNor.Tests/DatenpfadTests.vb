@@ -1,6 +1,6 @@
 Imports System.IO
 
-' J2/J3, frmDBEingabe: the data location (local folder, import, server path, offline copy), saving it
+' frmDBEingabe at the first start and for the licences: the data location (local folder, import, server path, offline copy), saving it
 ' to the registry and closing with unsaved changes.
 Public Class DatenpfadTests
 

@@ -1,7 +1,7 @@
 Imports C1.Win.C1Report
 Imports Infragistics.Win.UltraWinToolbars
 
-' J14: printing the contents (GetDruckInhaltsverzeichnis, repInh_StartSection) into frmPrint.
+' Printing the contents (GetDruckInhaltsverzeichnis, repInh_StartSection) into frmPrint.
 Public Class DruckTests
 
     <Fact>

@@ -2,7 +2,7 @@ Imports System.Diagnostics
 Imports System.IO
 Imports System.Reflection
 
-' J2: the start-up of frmHaupt (its first Activated): the path prompt, frmDBEingabe, the splash, the
+' The start-up of frmHaupt (its first Activated): the path prompt, frmDBEingabe, the splash, the
 ' data load with the licence check refusing the sample licences, the version check, a second copy.
 Public Class ErststartTests
 

@@ -1,6 +1,6 @@
 Imports Infragistics.Win.UltraWinTree
 
-' J7: the contents tree and lists of the main window; J8: the contents window and the open dialog.
+' The contents tree and lists of the main window; the contents window and the open dialog.
 ' The reference date is 1 March 2024 (licence valid until 2 March 2024), so 1.1.1.3 is withdrawn.
 Public Class InhaltTests
 

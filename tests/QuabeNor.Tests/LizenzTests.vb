@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Microsoft.Win32
 
-' J3 licence activation in frmDBEingabe; J4 the extended path editor (F10) and the local licence
+' Licence activation in frmDBEingabe; the extended path editor (F10) and the local licence
 ' dialogs. The sample licences are invalid and the licence server stand-in refuses every licence.
 Public Class LizenzTests
 

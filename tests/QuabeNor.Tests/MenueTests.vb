@@ -1,7 +1,7 @@
 Imports Infragistics.Win.UltraWinToolbars
 Imports Microsoft.Win32
 
-' J15: Datei and Fenster menus; J16: the equivalence lists and frmAequivalenz; J17: FSV links, Info and
+' Datei and Fenster menus; the equivalence lists and frmAequivalenz; FSV links, Info and
 ' the RENBEDOR-aktuell info forms with their links.
 Public Class MenueTests
 

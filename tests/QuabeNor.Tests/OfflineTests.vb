@@ -1,7 +1,7 @@
 Imports System.Globalization
 Imports System.IO
 
-' J22: start with a server data path and its offline copy (registry LastDB, ServerDB, OfflineDB and
+' Start with a server data path and its offline copy (registry LastDB, ServerDB, OfflineDB and
 ' ServerDBLast, the last server contact as MMyyyydd): the offer to switch when the server is down, the
 ' 21-day warning and the 3-month stop, and WriteServerConnection when the server is back.
 Public Class OfflineTests

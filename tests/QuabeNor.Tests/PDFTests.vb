@@ -2,7 +2,7 @@ Imports System.IO
 Imports AxVSPDFViewerX
 Imports Infragistics.Win.UltraWinToolbars
 
-' J9: the PDF viewer window frmPDF; J18: a document of another type opened through its association.
+' The PDF viewer window frmPDF; a document of another type opened through its association.
 Public Class PDFTests
 
     Private Shared Function Texte(ByVal aktNodes As TreeNodeCollection) As String()

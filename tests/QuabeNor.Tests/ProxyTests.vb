@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-' J5: the proxy dialog frmOPTKonfiguration (here from frmDBEingabe's proxy button).
+' The proxy dialog frmOPTKonfiguration (here from frmDBEingabe's proxy button).
 Public Class ProxyTests
 
     <Fact>

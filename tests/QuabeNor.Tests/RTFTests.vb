@@ -1,4 +1,4 @@
-' J10: the RTF text of an exception entry, opened from the contents tree.
+' The RTF text of an exception entry, opened from the contents tree.
 Public Class RTFTests
 
     <Fact>

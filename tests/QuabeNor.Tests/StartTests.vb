@@ -1,4 +1,4 @@
-' J1: Sub Main opens the main window where the registry placed it and saves its placement on closing.
+' Sub Main opens the main window where the registry placed it and saves its placement on closing.
 Public Class StartTests
 
     <Fact>

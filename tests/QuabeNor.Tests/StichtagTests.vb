@@ -1,4 +1,4 @@
-' J12: the reference date (date picker and frmStichdatum) rebuilds the contents; J13: the product group.
+' The reference date (date picker and frmStichdatum) rebuilds the contents; the product group.
 Public Class StichtagTests
 
     <Fact>

@@ -1,4 +1,4 @@
-' J11: the main window's full-text search over FSVIG.
+' The main window's full-text search over FSVIG.
 Public Class SucheTests
 
     <Fact>

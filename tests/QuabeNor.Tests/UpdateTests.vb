@@ -5,12 +5,12 @@ Imports System.Xml
 Imports System.Xml.Serialization
 Imports QuabeNor.RENBEDORWebService
 
-' J19 to J21 and the folder copy, run as their buttons run them behind the licence check. The sample
+' The web, CD and server updates and the folder copy, run as their buttons run them behind the licence check. The sample
 ' "CD" and "server" folders carry the update rows: among them the new document 1.1.2.3 (version
 ' PV-1.1.2.3-1, file STR_1.1.2.3_v1.pdf, its index) and the changed heading ST-1.2.
 Public Class UpdateTests
 
-    ' J19: the reminder at start for an overdue licence of type 1, "Ja", then the web update window:
+    ' The reminder at start for an overdue licence of type 1, "Ja", then the web update window:
     ' details, the software check against the stand-in, the refused sample licences, the log saved, the
     ' reminder box.
     <Fact>
@@ -55,7 +55,7 @@ Public Class UpdateTests
         Assert.Equal("Nein", RegDatenlesenUpdateRemember())
     End Sub
 
-    ' J19 with the service not reachable (its proxy setting points at a port that nothing answers), the
+    ' The web update with the service not reachable (its proxy setting points at a port that nothing answers), the
     ' details open: the program's message, shown on the window's thread, and the window usable again.
     <Fact>
     Public Sub WebUpdate_DienstNichtErreichbar_MeldungUndFensterBedienbar()
@@ -90,7 +90,7 @@ Public Class UpdateTests
         Assert.Contains("Die Verbindung mit dem RENBEDOR-Service konnte nicht hergestellt werden.", strLog)
     End Sub
 
-    ' J19 behind the licence check, for a licence whose date has passed: renewal and check are asked of
+    ' The web update behind the licence check, for a licence whose date has passed: renewal and check are asked of
     ' the licence server (the stand-in), which refuses; the refusal stands in the log on lines of its own.
     <Fact>
     Public Sub WebUpdate_HinterDerLizenzpruefung_LizenzserverLehntAb()
@@ -109,7 +109,7 @@ Public Class UpdateTests
         End Using
     End Sub
 
-    ' J19 behind the licence and the licence server: the catalogue that UpdateServerDaten delivers
+    ' The web update behind the licence and the licence server: the catalogue that UpdateServerDaten delivers
     ' (built from the "server" folder and passed through the service's serializer) merged and
     ' written; the files and index come through UpdateGetFile and UpdateGetFileIndex.
     <Fact>
@@ -132,7 +132,7 @@ Public Class UpdateTests
         Assert.Contains("07/2024", Seitenindex(strLokal, "PV-1.1.1.2-1"))
     End Sub
 
-    ' J20: no CD drive here, so the folder is chosen in the file dialog; then closing reloads.
+    ' The CD update: no CD drive here, so the folder is chosen in the file dialog; then closing reloads.
     <Fact>
     Public Sub CDUpdate_SchreibtZeilenKopiertDateienUndLaedtNeu()
         RegistryLeeren()
@@ -164,7 +164,7 @@ Public Class UpdateTests
         Assert.Contains(lstMeldungen, Function(m) m.Contains("Lizenz"))
     End Sub
 
-    ' J21: the server folder into the offline copy, licences mirrored (1002 is missing on the server).
+    ' The server update: the server folder into the offline copy, licences mirrored (1002 is missing on the server).
     <Fact>
     Public Sub ServerUpdate_SpiegeltLizenzenZeilenDateienUndIndex()
         RegistryLeeren()
