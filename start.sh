@@ -9,10 +9,10 @@
 set -u
 root=$(cd "$(dirname "$0")" && pwd)
 port=${QUABENOR_PORT:-8731}
-exe="$root/002_QuabeNor/src/bin/Debug/net48/QuabeNor.exe"
+exe="$root/QuabeNor/src/bin/Debug/net48/QuabeNor.exe"
 server="$root/stubs/RENBEDORService/bin/Debug/net48/RENBEDORService.exe"
 [ -f "$exe" ] && [ -f "$server" ] || dotnet build "$root/QuabeNor.slnx" -c Debug -nologo -v q -clp:ErrorsOnly || exit 1
-[ -d "$root/002_QuabeNor/data/out/sample" ] || python3 "$root/002_QuabeNor/data/build.py" || exit 1
+[ -d "$root/QuabeNor/data/out/sample" ] || python3 "$root/QuabeNor/data/build.py" || exit 1
 data=""
 [ -z "${1:-}" ] || data=$(cd "$1" && pwd) || exit 1
 
@@ -25,11 +25,11 @@ export PATH="$root/stubs/Browser/xdg:$PATH"
 export STUB_BROWSER_LOG=${STUB_BROWSER_LOG:-$HOME/.quabenor/browser.log}
 export STUB_VIEWER_LOG=${STUB_VIEWER_LOG:-$HOME/.quabenor/viewer.log}
 
-mono "$server" "$root/002_QuabeNor/data/out/server" "$port" > "$HOME/.quabenor/service.log" 2>&1 &
+mono "$server" "$root/QuabeNor/data/out/server" "$port" > "$HOME/.quabenor/service.log" 2>&1 &
 service=$!
 trap 'kill $service 2>/dev/null' EXIT
 
-echo "Data folders: $root/002_QuabeNor/data/out/sample (client), .../out/server, .../out/CD"
+echo "Data folders: $root/QuabeNor/data/out/sample (client), .../out/server, .../out/CD"
 cd "$(dirname "$exe")"
 if [ -n "${DISPLAY:-}" ]; then
     mono "$exe"

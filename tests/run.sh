@@ -5,7 +5,7 @@ set -uo pipefail
 root=$(cd "$(dirname "$0")/.." && pwd)
 cd "$root"
 dotnet build QuabeNor.slnx -c Debug -nologo -v q -clp:ErrorsOnly || exit 1
-python3 002_QuabeNor/data/build.py > /dev/null || exit 1
+python3 QuabeNor/data/build.py > /dev/null || exit 1
 sh stubs/Printer/setup.sh || exit 1
 bin="$root/tests/QuabeNor.Tests/bin/Debug/net48"
 export MONO_IOMAP=all

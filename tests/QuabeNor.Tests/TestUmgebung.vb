@@ -2,13 +2,13 @@ Imports System.IO
 Imports System.Reflection
 Imports Microsoft.Win32
 
-' Test helpers: fresh copies of the sample data (002_QuabeNor/data/out, built by tests/run.sh), the
+' Test helpers: fresh copies of the sample data (QuabeNor/data/out, built by tests/run.sh), the
 ' program's registry key cleared, and the program's modal dialogs answered while a job runs.
 Module TestUmgebung
 
     ' The repository root, seen from the test assembly (tests/QuabeNor.Tests/bin/Debug/net48).
     Public ReadOnly Wurzel As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(Dialoge).Assembly.Location), "..", "..", "..", "..", ".."))
-    Public ReadOnly DatenOut As String = Path.Combine(Wurzel, "002_QuabeNor", "data", "out")
+    Public ReadOnly DatenOut As String = Path.Combine(Wurzel, "QuabeNor", "data", "out")
     ' This run's folder in the temporary folder, which holds what the tests copy or make; removed when the
     ' run ends.
     Public ReadOnly TestOrdner As String = NeuerTestOrdner()
