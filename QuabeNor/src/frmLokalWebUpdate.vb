@@ -279,7 +279,6 @@ Partial Public Class frmLokalWebUpdate
                 streamData = File.CreateText(dlgSave.FileName)
 
                 streamData.Write(txtLog.Text)
-                streamData.Close()
 
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical)

@@ -76,7 +76,6 @@ Public Class frmOPTKonfiguration
                 strSYSProxyDomain = txtSYSProxyDomain.Text
 
 
-                regKey.Close()
                 Datenschreiben = True
 
 

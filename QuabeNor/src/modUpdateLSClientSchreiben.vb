@@ -85,12 +85,7 @@ Module modUpdateLSClientSchreiben
 			WriteUpdateLSClient = True
 		Finally
 			' The connections are closed after all steps, also when a step throws.
-			myConnData.Close()
-			myConnIndex.Close()
-			myConnSeitenIndex.Close()
-			myConnData.Dispose()
-			myConnIndex.Dispose()
-			myConnSeitenIndex.Dispose()
+			Call CloseConnections()
 		End Try
 
 	End Function
