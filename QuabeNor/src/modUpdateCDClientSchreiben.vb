@@ -115,17 +115,24 @@ Module modUpdateCDClientSchreiben
 			returnValue.strMeldung = "Datei " & strTitel & " ist nicht vorhanden"
 		Else
 			Dim strFileNameTemp As String = strFilename & ".tmp"
-			' File.Copy without the overwrite flag throws when the target exists, so the older
-			' copy is removed first. Delete and copy errors are not caught here and leave this
-			' function as exceptions.
-			If File.Exists(strSYSDBPfad & "\" & strFilename) = True Then
-				File.Delete(strSYSDBPfad & "\" & strFilename)
-			End If
-			File.Copy(strAktCDPfad & "\" & strFilename, strSYSDBPfad & "\" & strFilename)
-			' Clears the attributes carried over from the medium, such as ReadOnly. A read-only
-			' target would make the File.Delete above throw the next time the same file is
-			' updated.
-			File.SetAttributes(strSYSDBPfad & "\" & strFilename, CType(0, FileAttributes))
+			Try
+				' File.Copy without the overwrite flag throws when the target exists, so the older
+				' copy is removed first.
+				If File.Exists(strSYSDBPfad & "\" & strFilename) = True Then
+					File.Delete(strSYSDBPfad & "\" & strFilename)
+				End If
+				File.Copy(strAktCDPfad & "\" & strFilename, strSYSDBPfad & "\" & strFilename)
+				' Clears the attributes carried over from the medium, such as ReadOnly. A read-only
+				' target would make the File.Delete above throw the next time the same file is
+				' updated.
+				File.SetAttributes(strSYSDBPfad & "\" & strFilename, CType(0, FileAttributes))
+			Catch expDatei As Exception
+				' A local copy that is open or locked is reported like a missing file: strIDIndex
+				' stays empty, the caller skips the row and the update goes on.
+				subMeldung(expDatei.Message)
+				returnValue.strMeldung = expDatei.Message
+				Return returnValue
+			End Try
 			subMeldung("Datei " & strTitel & " korrekt übertragen")
 
 			'Wenn Datei übertragen ist dann Index merken zu Eintragen

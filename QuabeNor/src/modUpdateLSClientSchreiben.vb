@@ -110,8 +110,9 @@ Module modUpdateLSClientSchreiben
 
 	''' <summary>
 	''' Copies one file by the same relative name from the server folder to the offline folder. On
-	''' success strMeldung is empty and strIDIndex holds the given ID; on a missing file strIDIndex
-	''' stays empty. Exceptions from Delete or Copy are not caught here and reach the caller.
+	''' success strMeldung is empty and strIDIndex holds the given ID; on a missing file, or when
+	''' Delete or Copy fails (a local copy that is open or locked), strIDIndex stays empty and
+	''' strMeldung holds the reason.
 	''' </summary>
 	Private Function WriteFile(ByVal strFilename As String, ByVal strTitel As String, ByVal strIDIndex As String) As WriteClient
 
@@ -126,15 +127,22 @@ Module modUpdateLSClientSchreiben
 			WriteFile.strMeldung = "Datei " & strTitel & " ist nicht vorhanden"
 		Else
 			Dim strTMPFilename As String = strFilename & ".tmp"
-			' File.Copy without an overwrite flag throws if the target exists, so the old local
-			' copy is deleted first.
-			If File.Exists(strAktOfflinePfad & "\" & strFilename) = True Then
-				File.Delete(strAktOfflinePfad & "\" & strFilename)
-			End If
-			System.IO.File.Copy(strAktServerPfad & "\" & strFilename, strAktOfflinePfad & "\" & strFilename)
-			' This resets the attributes of the copy, for example a read-only flag taken over from
-			' the server file. The next run can then delete the file in the step above.
-			File.SetAttributes(strAktOfflinePfad & "\" & strFilename, vbNormal)
+			Try
+				' File.Copy without an overwrite flag throws if the target exists, so the old local
+				' copy is deleted first.
+				If File.Exists(strAktOfflinePfad & "\" & strFilename) = True Then
+					File.Delete(strAktOfflinePfad & "\" & strFilename)
+				End If
+				System.IO.File.Copy(strAktServerPfad & "\" & strFilename, strAktOfflinePfad & "\" & strFilename)
+				' This resets the attributes of the copy, for example a read-only flag taken over
+				' from the server file. The next run can then delete the file in the step above.
+				File.SetAttributes(strAktOfflinePfad & "\" & strFilename, vbNormal)
+			Catch expDatei As Exception
+				' Like a missing file: the caller skips this row and the update goes on.
+				subMeldung(expDatei.Message)
+				WriteFile.strMeldung = expDatei.Message
+				Exit Function
+			End Try
 
 			subMeldung("Datei " & strTitel & " korrekt übertragen")
 			WriteFile.strIDIndex = strIDIndex

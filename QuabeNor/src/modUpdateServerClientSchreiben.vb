@@ -175,16 +175,24 @@ Module modUpdateServerClientSchreiben
         ' 1048576 bytes written against a reported 1048576 passes, while any difference goes to
         ' the failure branch.
         If myFileInfo.Length = aktUpdateWebFileDetail.dblFileSize Then
-            ' File.Copy without the overwrite flag throws when the target exists, so the old file
-            ' is deleted first.
-            If File.Exists(strFilenameNew) Then
-                File.Delete(strFilenameNew)
-            End If
+            Try
+                ' File.Copy without the overwrite flag throws when the target exists, so the old
+                ' file is deleted first.
+                If File.Exists(strFilenameNew) Then
+                    File.Delete(strFilenameNew)
+                End If
 
-            File.Copy(strFilenameNewTMP, strFilenameNew)
-            ' Resetting the attributes keeps a read-only flag from blocking the File.Delete of the
-            ' next update.
-            File.SetAttributes(strFilenameNew, FileAttribute.Normal)
+                File.Copy(strFilenameNewTMP, strFilenameNew)
+                ' Resetting the attributes keeps a read-only flag from blocking the File.Delete of
+                ' the next update.
+                File.SetAttributes(strFilenameNew, FileAttribute.Normal)
+            Catch myException As Exception
+                ' A local file that is open or locked holds back only its row, as a failed
+                ' transfer does; the update goes on.
+                subMeldung("Fehlerhafte Übertragung der Datei " + strTitel)
+                strMeldung.strMeldung = myException.Message
+                Return strMeldung
+            End Try
             If File.Exists(strFilenameNewTMP) Then
                 File.Delete(strFilenameNewTMP)
             End If

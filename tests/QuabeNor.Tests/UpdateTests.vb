@@ -125,7 +125,7 @@ Public Class UpdateTests
             Assert.Equal("YES", MakeServerClientAbgleich(dsClientUp, aktLieferung.ServerDaten, strSYSIDProduktgruppe, Now, GetLetzterStichtag(Now)))
             strSYSProxyServer = ""
             Using aktService As New RENBEDORService With {.Url = aktLieferung.strUrl}
-                WriteUpdateServerClient(dsClientUp, frmWeb, aktService, Now, GetLetzterStichtag(Now), "", "", "", "", "", "")
+                MitGesperrterDatei(Path.Combine(strLokal, "AP_Erdbau_1.pdf"), Sub() WriteUpdateServerClient(dsClientUp, frmWeb, aktService, Now, GetLetzterStichtag(Now), "", "", "", "", "", ""))
             End Using
         End Using
         PruefeUpdate(strLokal, strServer)
@@ -150,7 +150,7 @@ Public Class UpdateTests
                                                    End Sub),
                                             DialogResult.Yes,
                                             Datei(Path.Combine(strCD, "RENBEDOR.fgd")))
-                Rufe(aktFrmHaupt, "openLokalCDUpdate")
+                MitGesperrterDatei(Path.Combine(strLokal, "AP_Erdbau_1.pdf"), Sub() Rufe(aktFrmHaupt, "openLokalCDUpdate"))
                 lstMeldungen = aktDialoge.Meldungen
             End Using
             ' Closing reloads the main window: its data and windows cleared, then loaded again (the
@@ -184,7 +184,10 @@ Public Class UpdateTests
                                          strLog = CType(f, frmLokalServerUpdate).txtLog.Text
                                          Rufe(f, "butBeenden_Click", f, EventArgs.Empty)
                                      End Sub))
-                Rufe(aktFrmHaupt, "openLokalServerUpdate")
+                ' The LAN update copies only the files of new rows: here the new article's file is
+                ' already in the offline folder (copied there by hand) and open.
+                File.Copy(Path.Combine(strOffline, "AP_Asphalt_1.pdf"), Path.Combine(strOffline, "AP_Asphalt_2.pdf"))
+                MitGesperrterDatei(Path.Combine(strOffline, "AP_Asphalt_2.pdf"), Sub() Rufe(aktFrmHaupt, "openLokalServerUpdate"))
             End Using
         End Using
         Assert.Contains("Lizenz 1002 gelöscht", strLog)
@@ -227,6 +230,23 @@ Public Class UpdateTests
         Assert.Equal(File.ReadAllBytes(Path.Combine(strQuelle, strDatei)), File.ReadAllBytes(Path.Combine(strZiel, strDatei)))
         Assert.Equal(Seitenindex(strQuelle, "PV-1.1.2.3-1"), Seitenindex(strZiel, "PV-1.1.2.3-1"))
         Assert.NotEqual("", Seitenindex(strZiel, "PV-1.1.2.3-1"))
+        ' The tables after the locked article's were written too.
+        Assert.Equal(File.ReadAllBytes(Path.Combine(strQuelle, "Aktuell_Strasse_2024-2.pdf")), File.ReadAllBytes(Path.Combine(strZiel, "Aktuell_Strasse_2024-2.pdf")))
+    End Sub
+
+    ''' <summary>
+    ''' Runs the update with a local document file locked against deleting and overwriting (chattr
+    ''' +i, as Windows locks a document that is open), then checks that the old file stayed.
+    ''' </summary>
+    Private Shared Sub MitGesperrterDatei(ByVal strDatei As String, ByVal aktUpdate As Action)
+        Dim bytAlt() As Byte = File.ReadAllBytes(strDatei)
+        Process.Start("chattr", "+i """ & strDatei & """").WaitForExit()
+        Try
+            aktUpdate()
+        Finally
+            Process.Start("chattr", "-i """ & strDatei & """").WaitForExit()
+        End Try
+        Assert.Equal(bytAlt, File.ReadAllBytes(strDatei))
     End Sub
 
     ''' <summary>The page index text of one document in a data folder, read by the program's index reader.</summary>
